@@ -1,0 +1,79 @@
+Imports System
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Windows.Forms
+Imports Norroto.West.Core.Forms
+Imports CalviRex.MyApplication
+Imports CalviRex.Errors
+
+Namespace CalviRex
+
+''' <summary>
+''' The.Netは起動時に以下のメソッドをコールします。
+''' </summary>
+Module MainModule
+
+    ''' <summary>
+    ''' メインメソッド
+    ''' </summary>
+    <STAThread()> _
+    Public Sub Main()
+
+        '二重起動チェック
+        If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
+            ' Another process with the same name is already running. Matching is by process name
+            ' only, so any executable with this name counts.
+            MessageBoxExBase.ShowWarning("既にシステムが起動しています。")
+            ' End stops the process at once, before any folders are created or a window opens.
+            Application.Exit()
+            End
+        End If
+
+        Dim args As String() = Environment.GetCommandLineArgs()
+
+        '必要なディレクトリを生成
+        FirstAppSetup()
+
+        '初期化処理
+        Dim sharedInfo As New SharedInformation
+
+        '例外ハンドラセット
+        sharedInfo.MyExHandler = New ExceptionHandlerEx
+        ' The handler is configured before the main window exists, so its settings are in place
+        ' for the whole run.
+        sharedInfo.MyExHandler.IsExportLog = True
+        sharedInfo.MyExHandler.LogFilePath = sharedInfo.GetAppDataRoot() & "\NorrotoSystemError.log"
+
+        '起動準備が整ったらアプリケーションを起動
+        Application.EnableVisualStyles()
+
+        ' Using disposes the main form once Application.Run returns.
+        Using frm As New Bond999
+            ' Assigned before Run so the form's Load handlers already see it.
+            frm.SharedInfo = sharedInfo
+            Application.Run(frm)
+        End Using
+
+    End Sub
+
+    ''' <summary>
+    ''' 必要なディレクトリを生成します。
+    ''' </summary>
+    Private Sub FirstAppSetup()
+
+        ' A separate instance used only to read folder paths. It shares no state with the one
+        ' built in Main.
+        Dim sn As New SharedInformation
+
+        If Not Directory.Exists(sn.GetUserSettingPath()) Then
+            ' CreateDirectory also creates any missing parent folders.
+            Directory.CreateDirectory(sn.GetUserSettingPath())
+        End If
+        If Not Directory.Exists(sn.GetMasterPackWorkDirPath()) Then
+            Directory.CreateDirectory(sn.GetMasterPackWorkDirPath())
+        End If
+
+    End Sub
+
+End Module
+End Namespace
