@@ -227,7 +227,7 @@ Public Class Bond999
         ' Sorting starts off for every column. The checkbox flips each column's mode rather than
         ' reading its Checked value.
         dgvCsv.DataSource = csvRecords
-        For Each dc As DataGridViewColumn In dgvCsv.Columns
+        For Each dc As System.Windows.Forms.DataGridViewColumn In dgvCsv.Columns
             dc.SortMode = DataGridViewColumnSortMode.NotSortable
         Next
 
@@ -238,7 +238,7 @@ Public Class Bond999
     End Sub
 
     Private Sub chkColumnSort_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkColumnSort.CheckedChanged
-        For Each dc As DataGridViewColumn In dgvCsv.Columns
+        For Each dc As System.Windows.Forms.DataGridViewColumn In dgvCsv.Columns
             If dc.SortMode = DataGridViewColumnSortMode.NotSortable Then
                 dc.SortMode = DataGridViewColumnSortMode.Automatic
             Else

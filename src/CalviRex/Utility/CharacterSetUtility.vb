@@ -46,7 +46,7 @@ Namespace CalviRex.Utility
 
             Finally
                 ' Releases the COM object even if detection throws.
-                System.Runtime.InteropServices.Marshal.FinalReleaseComObject(mlang)
+                If System.Runtime.InteropServices.Marshal.IsComObject(mlang) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(mlang)
             End Try
 
             Return enc

@@ -185,7 +185,7 @@ Public Class ButtonExBase
     <Category("Extend - 動作")> _
     <Description("他のコントロールのEnabledやVisibleなどの連動情報を設定します。")> _
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
-    Public ReadOnly Property LinkControl As List(Of LinkControlSetteing)
+    Public ReadOnly Property LinkControl As List(Of LinkControlSetteing) Implements Norroto.West.Core.Intfs.ILinkControl.LinkControl
         Get
             Return _linkControl
         End Get

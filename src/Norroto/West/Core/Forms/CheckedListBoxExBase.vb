@@ -182,7 +182,7 @@ Namespace Norroto.West.Core.Forms
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
         <Description("コントロール独自でエラープロバイダの表示方法を指定する場合に設定する内容です。")> _
         <Category("Extend - エラーチェック")> _
-        Public ReadOnly Property ErrorProviderSetting() As InputErrorProviderSetting Implements IInputError.ErrorProviderSetting
+        Public ReadOnly Property ErrorProviderSetting() As InputErrorProviderSetting
             Get
                 Return _errorProviderSetting
             End Get
@@ -192,7 +192,7 @@ Namespace Norroto.West.Core.Forms
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
         <Description("コントロールで処理するエラー処理(動作など)を指定する場合に設定する内容です。")> _
         <Category("Extend - エラーチェック")> _
-        Public ReadOnly Property ErrorSetting() As Errors.InputErrorSetting Implements IInputError.ErrorSetting
+        Public ReadOnly Property ErrorSetting() As Errors.InputErrorSetting
             Get
                 Return _errorSetting
             End Get
@@ -215,7 +215,7 @@ Namespace Norroto.West.Core.Forms
         <DefaultValue(GetType(ClearTypeList), "UnCheckedAll")> _
         <Description("自動でクリア処理が行われた場合の動作を設定します")> _
         <Category("Extend - 初期化")> _
-        Public Property ClearType() As ClearTypeList Implements IControlClear.ClearType
+        Public Property ClearType() As ClearTypeList
             Get
                 Return _clearTypeList
             End Get
@@ -307,7 +307,7 @@ Namespace Norroto.West.Core.Forms
                 Return True
             End If
 
-            Dim beginEvent As New IInputError.ErrorCheckingEventArgs
+            Dim beginEvent As New ErrorCheckingEventArgs
             RaiseEvent ErrorChecking(Me, beginEvent) ' ----<ErrorChecking event>--- 
             ' A cancelled check counts as passed.
             If beginEvent.Cancel Then
@@ -318,7 +318,7 @@ Namespace Norroto.West.Core.Forms
             ' When the control's own rule fails, ErrorChecked is not raised.
             If MyErrorCheck() = False Then Return False
 
-            Dim iendEvent As New IInputError.ErrorCheckedEventArgs
+            Dim iendEvent As New ErrorCheckedEventArgs
             RaiseEvent ErrorChecked(Me, iendEvent) ' ----<ErrorChecked event>--- 
 
             If iendEvent.ErrorMessage.Count > 0 Then
@@ -341,7 +341,7 @@ Namespace Norroto.West.Core.Forms
             ' Errors are cleared even if a handler then cancels the clear.
             Call ClearErrorItem() ' ----<クリア処理>---
 
-            Dim beginEvent As New IControlClear.ControlClearingEventArgs
+            Dim beginEvent As New ControlClearingEventArgs
             RaiseEvent ControlClearing(Me, beginEvent) ' ----<ControlClearing event>--- 
             ' Cancelling skips the reset and ControlCleared.
             If beginEvent.Cancel Then
@@ -370,7 +370,7 @@ Namespace Norroto.West.Core.Forms
             End If
 
 
-            Dim iendEvent As New IControlClear.ControlClearedEventArgs
+            Dim iendEvent As New ControlClearedEventArgs
             RaiseEvent ControlCleared(Me, iendEvent) ' ----<ControlCleared event>--- 
 
         End Sub
@@ -546,7 +546,7 @@ Namespace Norroto.West.Core.Forms
                 End If
 
 
-                Dim beginEvent As New IInputControl.KeyPressEnterEventArgs
+                Dim beginEvent As New KeyPressEnterEventArgs
                 ' Raised for every Enter that gets past the error check, even when the control is
                 ' not set to move on Enter.
                 RaiseEvent KeyPressEnter(Me, beginEvent) ' ----<KeyPressEnter event>--- 

@@ -193,7 +193,7 @@ Namespace Norroto.West.Core.Forms
         ''' <summary>
         ''' Shadowed, so EnabledAnyChanged is raised only when Enabled is set through this type.
         ''' </summary>
-        Public Overloads Property Enabled() As Boolean Implements ILinkControl.Enabled
+        Public Overloads Property Enabled() As Boolean
             Get
                 Return MyBase.Enabled
             End Get
@@ -203,7 +203,7 @@ Namespace Norroto.West.Core.Forms
             End Set
         End Property
 
-        Public Overloads Property Visible() As Boolean Implements ILinkControl.Visible
+        Public Overloads Property Visible() As Boolean
             Get
                 Return MyBase.Visible
             End Get
@@ -237,7 +237,7 @@ Namespace Norroto.West.Core.Forms
         System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content), _
         System.ComponentModel.Browsable(True), System.ComponentModel.Description("入力関連のコントロール全般での共通設定を行います。"), _
         System.ComponentModel.DefaultValue(False)> _
-        Public ReadOnly Property ControlSetting() As InputControlSetting
+        Public ReadOnly Property ControlSetting() As InputControlSetting Implements IInputControl.ControlSetting
             Get
                 Return _myControlSetting
             End Get
@@ -346,7 +346,7 @@ Namespace Norroto.West.Core.Forms
         End Property
 
         <System.ComponentModel.Browsable(False)> _
-        Public ReadOnly Property ErrorInfo() As InputErrorInfo
+        Public ReadOnly Property ErrorInfo() As InputErrorInfo Implements IInputError.ErrorInfo
             Get
                 Return Me._errorInfo
             End Get
@@ -403,7 +403,7 @@ Namespace Norroto.West.Core.Forms
         System.ComponentModel.Category("Extend - 初期化"), _
         System.ComponentModel.Description("自動でクリア処理を行う場合はTrueを設定します。"), _
         System.ComponentModel.DefaultValue(True)> _
-        Public Property IsControlClear() As Boolean
+        Public Property IsControlClear() As Boolean Implements IControlClear.IsControlClear
             Get
                 Return Me._isControlClear
             End Get
@@ -644,7 +644,7 @@ Namespace Norroto.West.Core.Forms
         ''' A new InputErrorInfo replaces the old one, so a reference obtained earlier from
         ''' ErrorInfo keeps the old errors.
         ''' </summary>
-        Public Sub ClearErrorItem() Implements IInputError.ClearErrorItem
+        Public Sub ClearErrorItem()
             Me._errorInfo = New InputErrorInfo
 
             MyForm.MyErrProvider.SetError(Me, "")

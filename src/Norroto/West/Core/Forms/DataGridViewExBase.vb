@@ -547,7 +547,7 @@ Namespace Norroto.West.Core.Forms
         <Browsable(True)> _
         <DefaultValue(True)> _
         <Description("自動でクリア処理を行う場合はTrueを設定します。ただし、エラーアイコンなどは設定に関係なくクリアします")> _
-        Public Property IsControlClear() As Boolean
+        Public Property IsControlClear() As Boolean Implements IControlClear.IsControlClear
             Get
                 Return _isControlClear
             End Get
@@ -873,7 +873,7 @@ Namespace Norroto.West.Core.Forms
         ''' Stringでの値操作を行うための関数です
         ''' </summary>
         ''' <remarks></remarks>
-        Public Default ReadOnly Property ItemStr(ByVal columnIndex As Integer, ByVal rowIndex As Integer) As String
+        Public ReadOnly Property ItemStr(ByVal columnIndex As Integer, ByVal rowIndex As Integer) As String
             Get
                 ' Nothing reads as ""; any other value goes through CType and throws when it
                 ' cannot be converted.
@@ -890,7 +890,7 @@ Namespace Norroto.West.Core.Forms
         ''' Stringでの値操作を行うための関数です
         ''' </summary>
         ''' <remarks></remarks>
-        Public Default ReadOnly Property ItemStr(ByVal columnName As String, ByVal rowIndex As Integer) As String
+        Public ReadOnly Property ItemStr(ByVal columnName As String, ByVal rowIndex As Integer) As String
             Get
                 If Me.Item(columnName, rowIndex).Value Is Nothing Then
                     Return ""
@@ -2984,7 +2984,7 @@ Namespace Norroto.West.Core.Forms
         ''' このメソッドは新規入力開始時などに呼ばれることを想定しています。
         ''' </summary>
         ''' <remarks></remarks>
-        Public Sub UserModifiedReset()
+        Public Sub UserModifiedReset() Implements IUserModified.UserModifiedReset
             ' The list is replaced before the exits below, so a disabled, hidden or read-only grid
             ' ends with an empty snapshot.
             _modifiedValue = New List(Of Dictionary(Of String, Object))
@@ -3266,7 +3266,7 @@ Namespace Norroto.West.Core.Forms
                         CType(Me.Columns(e.ColumnIndex), DataGridViewTextBoxColumnExBase)
 
                 ' Me(col, row) goes through ItemStr, so this is the text before any truncation.
-                Dim cellValue As String = Me(e.ColumnIndex, e.RowIndex)
+                Dim cellValue As String = Me.ItemStr(e.ColumnIndex, e.RowIndex)
 
                 ' For Numeric columns this resets MaxInputLength to 32767 before the byte check
                 ' below, so that check uses 32767 for them.
@@ -4527,7 +4527,7 @@ Namespace Norroto.West.Core.Forms
                             '非表示 チェックしない
                             Continue For
                         End If
-                        Dim targetValue As String = Me(col, rIndex)
+                        Dim targetValue As String = Me.ItemStr(col, rIndex)
                         If editValue = targetValue Then
                             SetCellErrorItem(Me.Item(col, row), MyForm.MyErrMessage.ErrMsgColumnDupe)
                             Return False
@@ -4754,10 +4754,10 @@ Namespace Norroto.West.Core.Forms
                     Dim isNullValue As Boolean = True
 
                     For Each colName As String In groupHeader
-                        If Me(colName, rIndex).Length > 0 Then
+                        If Me.ItemStr(colName, rIndex).Length > 0 Then
                             isNullValue = False
                         End If
-                        keyBuf.Append(Me(colName, rIndex))
+                        keyBuf.Append(Me.ItemStr(colName, rIndex))
                         keyBuf.Append(ControlChars.Tab).Append("|")
                     Next
 
@@ -5032,7 +5032,7 @@ Namespace Norroto.West.Core.Forms
                     maxLength += clmText.MaxNumericSeisu
                     maxLength += clmText.MaxNumericSyosu
 
-                    Dim cellText As String = Me(col, row)
+                    Dim cellText As String = Me.ItemStr(col, row)
                     ' An existing value longer than that keeps its full length, so it is not cut
                     ' when editing starts.
                     If cellText.Length > maxLength Then

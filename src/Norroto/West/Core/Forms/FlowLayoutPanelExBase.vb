@@ -21,7 +21,7 @@ Public Class FlowLayoutPanelExBase
     <Description("他のコントロールのEnabledやVisibleなどの連動情報を設定します。"), _
         Category("Extend - 動作"), Browsable(True), _
         DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
-    Public ReadOnly Property LinkControl() As List(Of LinkControlSetteing)
+    Public ReadOnly Property LinkControl() As List(Of LinkControlSetteing) Implements ILinkControl.LinkControl
         Get
             Return _linkControl
         End Get
@@ -43,7 +43,7 @@ Public Class FlowLayoutPanelExBase
 
 #End Region
 
-    Public Overloads Property Enabled As Boolean Implements Intfs.ILinkControl.Enabled
+    Public Overloads Property Enabled As Boolean
         Get
             Return MyBase.Enabled
         End Get
@@ -54,7 +54,7 @@ Public Class FlowLayoutPanelExBase
             OnEnabledAnyChanged(New EventArgs)
         End Set
     End Property
-    Public Overloads Property Visible As Boolean Implements Intfs.ILinkControl.Visible
+    Public Overloads Property Visible As Boolean
         Get
             Return MyBase.Visible
         End Get

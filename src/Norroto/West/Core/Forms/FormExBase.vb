@@ -914,7 +914,7 @@ Public Class FormExBase
         ' Returns Nothing when the file does not exist, before the key is built, so an OriginalKey
         ' setting without a key only throws once the file exists. SharedInfo must be set before
         ' any read or write.
-        If IO.File.Exists(Me.SharedInfo.ControlValueManagementPath) = False Then
+        If System.IO.File.Exists(Me.SharedInfo.ControlValueManagementPath) = False Then
             Return Nothing
         End If
 

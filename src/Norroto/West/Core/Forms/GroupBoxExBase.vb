@@ -21,7 +21,7 @@ Namespace Norroto.West.Core.Forms
     <Category("Extend - 動作"), _
      Description("他のコントロールのEnabledやVisibleなどの連動情報を設定します。"), Browsable(True), _
      DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
-    Public ReadOnly Property LinkControl As List(Of LinkControlSetteing)
+    Public ReadOnly Property LinkControl As List(Of LinkControlSetteing) Implements ILinkControl.LinkControl
       Get
         Return _linkControl
       End Get
@@ -32,7 +32,7 @@ Namespace Norroto.West.Core.Forms
     ''' GroupBox reference skips EnabledAnyChanged. Setting it through this type raises the event
     ''' every time, even when the value is unchanged.
     ''' </summary>
-    Public Overloads Property Enabled() As Boolean Implements ILinkControl.Enabled
+    Public Overloads Property Enabled() As Boolean
       Get
         Return MyBase.Enabled
       End Get
@@ -45,7 +45,7 @@ Namespace Norroto.West.Core.Forms
     ''' <summary>
     ''' Same as Enabled: a Control or GroupBox reference bypasses VisibleAnyChanged.
     ''' </summary>
-    Public Overloads Property Visible As Boolean Implements ILinkControl.Visible
+    Public Overloads Property Visible As Boolean
       Get
         Return MyBase.Visible
       End Get

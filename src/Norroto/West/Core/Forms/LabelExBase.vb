@@ -3,7 +3,6 @@ Option Explicit On
 Option Compare Binary
 
 Imports System.ComponentModel
-Imports System.Windows.Forms.VisualStyles
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 
@@ -34,7 +33,7 @@ Namespace Norroto.West.Core.Forms
         <Category("Extend - 初期化"), Browsable(True) _
         , Description("自動でクリア処理を行う場合はTrueを設定します。") _
         , DefaultValue(False)> _
-        Public Property IsControlClear As Boolean = False
+        Public Property IsControlClear As Boolean = False Implements IControlClear.IsControlClear
 
         <Category("Extend - 初期化"), Browsable(True) _
         , Description("自動でクリア処理が行われた場合に設定される文字です") _
@@ -474,7 +473,7 @@ Namespace Norroto.West.Core.Forms
             MyRefresh()
         End Sub
 
-        Public Sub ControlClear()
+        Public Sub ControlClear() Implements IControlClear.ControlClear
 
             ' A handler that sets Cancel stops the whole clear: the text stays, and ControlCleared
             ' is not raised.

@@ -20,7 +20,7 @@ Namespace Norroto.West.Core.Forms
         '''<summary>他コントロールとのリンク情報</summary>
         <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
         <Browsable(True), Category("Extend - 動作"), Description("他のコントロールのEnabledやVisibleなどの連動情報を設定します。")> _
-        Public ReadOnly Property LinkControl() As List(Of LinkControlSetteing)
+        Public ReadOnly Property LinkControl() As List(Of LinkControlSetteing) Implements Intfs.ILinkControl.LinkControl
             Get
                 Return _linkControl
             End Get

@@ -217,7 +217,7 @@ Namespace Norroto.West.Core.Forms
         ''' <value></value>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Shadows Property Enabled() As Boolean Implements IControlValueManagement.Enabled
+        Public Shadows Property Enabled() As Boolean
             Get
                 Return MyBase.Enabled
             End Get
@@ -236,7 +236,7 @@ Namespace Norroto.West.Core.Forms
         ''' <value></value>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Shadows Property Visible() As Boolean Implements ILinkControl.Visible
+        Public Shadows Property Visible() As Boolean
             Get
                 Return MyBase.Visible
             End Get
@@ -379,7 +379,7 @@ Namespace Norroto.West.Core.Forms
         , Browsable(True) _
         , DesignerSerializationVisibility(DesignerSerializationVisibility.Content) _
         , DefaultValue(False) _
-        > Public ReadOnly Property ControlSetting() As InputControlSetting Implements IUserModified.ControlSetting
+        > Public ReadOnly Property ControlSetting() As InputControlSetting Implements IInputControl.ControlSetting
             Get
                 Return _myControlSetting
             End Get
@@ -544,7 +544,7 @@ Namespace Norroto.West.Core.Forms
         , Description("必須入力チェックを行うかを設定します。必須チェックを行う場合はTrueに設定してください。") _
         , DefaultValue(False) _
         , Category("Extend - エラーチェック") _
-        > Public Property IsMustInput() As Boolean Implements IInputError.IsMustInput
+        > Public Property IsMustInput() As Boolean
             Get
                 Return _isMustInput
             End Get
@@ -564,7 +564,7 @@ Namespace Norroto.West.Core.Forms
         , Description("コントロール独自でエラープロバイダの表示方法を指定する場合に設定する内容です。") _
         , Category("Extend - エラーチェック") _
         , DesignerSerializationVisibility(DesignerSerializationVisibility.Content) _
-        > Public ReadOnly Property ErrorProviderSetting() As InputErrorProviderSetting Implements IInputError.ErrorProviderSetting
+        > Public ReadOnly Property ErrorProviderSetting() As InputErrorProviderSetting
             Get
                 Return _errorProviderSetting
             End Get
@@ -585,7 +585,7 @@ Namespace Norroto.West.Core.Forms
         , Description("コントロールで処理するエラー処理(動作など)を指定する場合に設定する内容です。") _
         , Category("Extend - エラーチェック") _
         , DesignerSerializationVisibility(DesignerSerializationVisibility.Content) _
-        > Public ReadOnly Property ErrorSetting() As InputErrorSetting Implements IInputError.ErrorSetting
+        > Public ReadOnly Property ErrorSetting() As InputErrorSetting
             Get
                 Return _errorSetting
             End Get
@@ -687,7 +687,7 @@ Namespace Norroto.West.Core.Forms
         , Description("自動でクリア処理を行う場合はTrueを設定します。") _
         , DefaultValue(True) _
         , Category("Extend - 初期化") _
-        > Public Property IsControlClear() As Boolean
+        > Public Property IsControlClear() As Boolean Implements IControlClear.IsControlClear
             Get
                 Return _isControlClear
             End Get
@@ -757,7 +757,7 @@ Namespace Norroto.West.Core.Forms
         , Category("Extend - 検索") _
         , Browsable(True) _
         , DefaultValue(GetType(ControlSearchModeList), "None") _
-        > Public Property ControlSearchMode() As ControlSearchModeList
+        > Public Property ControlSearchMode() As ControlSearchModeList Implements IControlSearch.ControlSearchMode
             Get
                 Return _controlSearchMode
             End Get
@@ -1010,7 +1010,7 @@ Namespace Norroto.West.Core.Forms
         ''' エラーチェックを行う
         ''' </summary>
         ''' <remarks></remarks>
-        Public Function ErrorCheck() As Boolean Implements IInputError.ErrorCheck, IControlValueManagement.ErrorCheck
+        Public Function ErrorCheck() As Boolean Implements IInputError.ErrorCheck
             '' エラー情報のクリア
             ClearErrorItem()
 
@@ -1079,7 +1079,7 @@ Namespace Norroto.West.Core.Forms
         ''' エラー項目のクリアを行う
         ''' </summary>
         ''' <remarks></remarks>
-        Public Sub ClearErrorItem() Implements IInputError.ClearErrorItem
+        Public Sub ClearErrorItem()
             '' エラー情報の初期化
             _errorInfo = New InputErrorInfo
 
@@ -1091,7 +1091,7 @@ Namespace Norroto.West.Core.Forms
         ''' コントロールのクリア処理を行う
         ''' </summary>
         ''' <remarks></remarks>
-        Public Sub ControlClear() Implements IControlClear.ControlClear, IControlValueManagement.ControlClear
+        Public Sub ControlClear() Implements IControlClear.ControlClear
             ' Errors are cleared before ControlClearing, so even a cancelled clear removes the
             ' error display.
             ClearErrorItem()

@@ -66,7 +66,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
         <DefaultValue("")> _
         <Category("Extend - 動作")> _
         <Browsable(True)> _
-        Public Property LinkTextColumnName() As String Implements IGridItemLink.LinkTextColumnName
+        Public Property LinkTextColumnName() As String
             Set(ByVal value As String)
                 _linkTextColumnName = value
             End Set
@@ -132,7 +132,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
         <DefaultValue(True)> _
         <Category("Extend - エラーチェック")> _
         <Browsable(True)> _
-        Public Property IsMustSelect() As Boolean Implements IInputGridColumn.IsMustSelect
+        Public Property IsMustSelect() As Boolean
             Set(ByVal value As Boolean)
                 _isMustSelect = value
             End Set
@@ -235,7 +235,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
         <DefaultValue(GetType(EnumType.DataGridViewColumnShowSearchIcon), "Auto")> _
         <Category("Extend - 表示")> _
         <Browsable(True)> _
-        Public Property ShowSearchIcon() As EnumType.DataGridViewColumnShowSearchIcon Implements IControlSearch.ShowSearchIcon
+        Public Property ShowSearchIcon() As EnumType.DataGridViewColumnShowSearchIcon
             Set(ByVal value As EnumType.DataGridViewColumnShowSearchIcon)
                 _showSearchIcon = value
             End Set

@@ -149,7 +149,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - 動作"), _
             System.ComponentModel.Description("このセルに入力された内容に連動するコンボスタイルが設定されている列の名前を取得／設定します。"), _
             System.ComponentModel.DefaultValue("")> _
-        Public Property LinkComboColumnName() As String Implements IGridItemLink.LinkComboColumnName
+        Public Property LinkComboColumnName() As String
             Get
                 Return _linkComboColumnName
             End Get
@@ -162,7 +162,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - 動作"), _
             System.ComponentModel.Description("Enterキー押下時のセルTabStop情報を設定します。"), _
             System.ComponentModel.DefaultValue(True)> _
-        Public Property CellTabStop() As Boolean Implements IGridItemLink.CellTabStop
+        Public Property CellTabStop() As Boolean Implements IInputGridColumn.CellTabStop
             Get
                 Return _cellTabStop
             End Get
@@ -227,7 +227,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - 動作"), _
             System.ComponentModel.Description("最大桁数が入力された場合に自動的に移動する場合はTrueを設定してください。"), _
             System.ComponentModel.DefaultValue(False)> _
-        Public Property IsMaxLengthAutoMove() As Boolean Implements IInputGridColumn.IsMaxLengthAutoMove
+        Public Property IsMaxLengthAutoMove() As Boolean
             Get
                 Return _isMaxLengthAutoMove
             End Get
@@ -240,7 +240,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - 動作"), _
             System.ComponentModel.Description("IsAutoFormatプロパティが指定されている場合にショートカット入力をサポートする場合はTrueを設定してください。現在は、日付のショートカット入力のみ対応しており、ローカル日付を使用して01や0201と入力すると20090201などと入力可能になります。"), _
             System.ComponentModel.DefaultValue(True)> _
-        Public Property IsShortCutInput() As Boolean Implements IInputGridColumn.IsShortCutInput
+        Public Property IsShortCutInput() As Boolean
             Get
                 Return _isShortCutInput
             End Get
@@ -253,7 +253,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - エラーチェック"), _
             System.ComponentModel.Description("エラーチェックの動作を設定します。設定値の詳しい内容は、[ Norroto.West.Core.Forms.DataGridViewColumn.DataGridViewTextBoxColumnExBase.ErrorCheckTypeList ]を参照してください。"), _
             System.ComponentModel.DefaultValue(GetType(ErrorCheckTypeList), "None")> _
-        Public Property ErrorCheckType() As ErrorCheckTypeList Implements IInputGridColumn.ErrorCheckType
+        Public Property ErrorCheckType() As ErrorCheckTypeList
             Get
                 Return _errorCheckType
             End Get
@@ -266,7 +266,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - エラーチェック"), _
             System.ComponentModel.Description("エラーチェックでNumericが選択されている場合にマイナスを許可する場合はTrueを設定します。"), _
             System.ComponentModel.DefaultValue(False)> _
-        Public Property IsNumericMinus() As Boolean Implements IInputGridColumn.IsNumericMinus
+        Public Property IsNumericMinus() As Boolean
             Get
                 Return _isNumericMinus
             End Get
@@ -279,7 +279,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - エラーチェック"), _
             System.ComponentModel.Description("エラーチェックでNumericが選択されている場合の許容される整数部の桁数を設定します。"), _
             System.ComponentModel.DefaultValue(0)> _
-        Public Property MaxNumericSeisu() As Integer Implements IInputGridColumn.MaxNumericSeisu
+        Public Property MaxNumericSeisu() As Integer
             Get
                 Return _maxNumericSeisu
             End Get
@@ -292,7 +292,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - エラーチェック"), _
             System.ComponentModel.Description("エラーチェックでNumericが選択されている場合の許容される小数部の桁数を設定します。"), _
             System.ComponentModel.DefaultValue(0)> _
-        Public Property MaxNumericSyosu() As Integer Implements IInputGridColumn.MaxNumericSyosu
+        Public Property MaxNumericSyosu() As Integer
             Get
                 Return _maxNumericSyosu
             End Get
@@ -305,7 +305,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - エラーチェック"), _
             System.ComponentModel.Description("必須入力チェックを行うかを設定します。必須チェックを行う場合はTrueに設定してください。"), _
             System.ComponentModel.DefaultValue(False)> _
-        Public Property IsMustInput() As Boolean Implements IInputGridColumn.IsMustInput
+        Public Property IsMustInput() As Boolean
             Get
                 Return _isMustInput
             End Get
@@ -318,7 +318,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - エラーチェック"), _
             System.ComponentModel.Description("入力可能な最小値を設定します。未入力の場合は最小値なしとみなします。また、[ ErrorCheckType = Numeric ]とされている場合は数値として比較を行います。"), _
             System.ComponentModel.DefaultValue("")> _
-        Public Property RangeMinValue() As String Implements IInputGridColumn.RangeMinValue
+        Public Property RangeMinValue() As String
             Get
                 Return _rangeMinValue
             End Get
@@ -331,7 +331,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - エラーチェック"), _
             System.ComponentModel.Description("入力可能な最大値を設定します。未入力の場合は最大値なしとみなします。また、[ ErrorCheckType = Numeric ]とされている場合は数値として比較を行います。"), _
             System.ComponentModel.DefaultValue("")> _
-        Public Property RangeMaxValue() As String Implements IInputGridColumn.RangeMaxValue
+        Public Property RangeMaxValue() As String
             Get
                 Return _rangeMaxValue
             End Get
@@ -344,7 +344,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - エラーチェック"), _
             System.ComponentModel.Description("範囲チェックの種別を設定します(以上、以下など)。"), _
             System.ComponentModel.DefaultValue(GetType(RangeCheckTypeList), "OverToUnder")> _
-        Public Property RangeCheckType() As RangeCheckTypeList Implements IInputGridColumn.RangeCheckType
+        Public Property RangeCheckType() As RangeCheckTypeList
             Get
                 Return _rangeCheckType
             End Get
@@ -357,7 +357,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - エラーチェック"), _
             System.ComponentModel.Description("ユニークな値の入力を行うか設定します。Trueを設定するとこの列で何か入力があり、その入力が他の行で入力された値と同じならエラーとします。また、このエラーチェックはユーザーが入力したタイミングだけでチェックを行うので[ DataGrivView.IsDupeInput ]プロパティで同様のチェックを設定する必要があります。"), _
             System.ComponentModel.DefaultValue(False)> _
-        Public Property IsUniqueInput() As Boolean Implements IInputGridColumn.IsUniqueInput
+        Public Property IsUniqueInput() As Boolean
             Get
                 Return _isUniqueInput
             End Get
@@ -370,7 +370,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - 表示"), _
             System.ComponentModel.Description("ヘッダの表示位置を設定します。"), _
             System.ComponentModel.DefaultValue(GetType(DataGridViewContentAlignment), "NotSet")> _
-        Public Property AlignmentHead() As DataGridViewContentAlignment Implements IInputGridColumn.AlignmentHead
+        Public Property AlignmentHead() As DataGridViewContentAlignment
             Get
                 Return _alignmentHead
             End Get
@@ -383,7 +383,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - 表示"), _
             System.ComponentModel.Description("ヘッダ以外の表示位置を設定します。"), _
             System.ComponentModel.DefaultValue(GetType(DataGridViewContentAlignment), "NotSet")> _
-        Public Property AlignmentRows() As DataGridViewContentAlignment Implements IInputGridColumn.AlignmentRows
+        Public Property AlignmentRows() As DataGridViewContentAlignment
             Get
                 Return _alignmentRows
             End Get
@@ -396,7 +396,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             System.ComponentModel.Category("Extend - 表示"), _
             System.ComponentModel.Description("検索アイコンの表示方法を設定します。"), _
             System.ComponentModel.DefaultValue(GetType(DataGridViewColumnShowSearchIcon), "Auto")> _
-        Public Property ShowSearchIcon() As DataGridViewColumnShowSearchIcon Implements IInputGridColumn.ShowSearchIcon
+        Public Property ShowSearchIcon() As DataGridViewColumnShowSearchIcon
             Get
                 Return _showSearchIcon
             End Get
@@ -446,9 +446,9 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
 #End Region
 
 #Region "Public Event"
-        Private Event ControlSearching(ByVal sender As Object, ByVal e As ColumnControlSearchingEventArgs) Implements IControlSearch.ControlSearching
-        Private Event ControlSearched(ByVal sender As Object, ByVal e As ColumnControlSearchedEventArgs) Implements IControlSearch.ControlSearched
-        Private Event UserControlSearch(ByVal sender As Object, ByVal e As ColumnUserControlSearchEventArgs) Implements IControlSearch.UserControlSearch
+        Private Event ControlSearching(ByVal sender As Object, ByVal e As ControlSearchingEventArgs) Implements IControlSearch.ControlSearching
+        Private Event ControlSearched(ByVal sender As Object, ByVal e As ControlSearchedEventArgs) Implements IControlSearch.ControlSearched
+        Private Event UserControlSearch(ByVal sender As Object, ByVal e As UserControlSearchEventArgs) Implements IControlSearch.UserControlSearch
 
 #End Region
 

@@ -1,0 +1,16 @@
+Namespace Norroto.West.Core.Forms
+    ''' <summary>
+    ''' ユーザーフォーマット(セル編集終了時)のイベント引数です。
+    ''' </summary>
+    Public Class UserFormatCellEndEditEventArgs
+        Inherits EventArgs
+
+        Public ReadOnly Property Cell As DataGridViewCell
+        Public Property CellValue As String
+
+        Public Sub New(ByVal cell As DataGridViewCell, ByVal cellValue As String)
+            _cell = cell
+            _cellValue = cellValue
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,14 @@
+Namespace Norroto.West.Core.Forms
+    ''' <summary>
+    ''' ユーザーフォーマット(フォーカス取得時)のイベント引数です。
+    ''' </summary>
+    Public Class UserFormatEnterEventArgs
+        Inherits EventArgs
+
+        Public Property TextValue As String
+
+        Public Sub New(ByVal textValue As String)
+            _textValue = textValue
+        End Sub
+    End Class
+End Namespace
