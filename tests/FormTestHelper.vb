@@ -1,0 +1,102 @@
+Imports System.IO
+Imports System.Text
+Imports CalviRex
+Imports CalviRex.MyApplication
+
+''' <summary>
+''' Builds the editor as MainModule does and answers the modal windows it opens.
+''' </summary>
+Public Class FormTestHelper
+
+    Public Shared ReadOnly Sjis As Encoding = Encoding.GetEncoding(932)
+
+    ''' <summary>A fresh folder that stands for the local application data root.</summary>
+    Public Shared Function NewDataRoot() As String
+        Dim dir = Path.Combine(Path.GetTempPath(), "bond999test_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", dir)
+        Return dir
+    End Function
+
+    Public Shared Function WriteCsv(ByVal dir As String, ByVal name As String, ByVal text As String) As String
+        Dim p = Path.Combine(dir, name)
+        File.WriteAllText(p, text, Sjis)
+        Return p
+    End Function
+
+    ''' <summary>The form built and shown as MainModule.Main builds it.</summary>
+    Public Shared Function OpenEditor() As Bond999
+        Dim sharedInfo As New SharedInformation
+        sharedInfo.MyExHandler = New Errors.ExceptionHandlerEx
+        sharedInfo.MyExHandler.IsExportLog = True
+        sharedInfo.MyExHandler.LogFilePath = sharedInfo.GetAppDataRoot() & "\NorrotoSystemError.log"
+        Dim frm As New Bond999
+        frm.SharedInfo = sharedInfo
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    ''' <summary>
+    ''' Runs the action; every modal window it opens is handed to answer (its buttons are clicked there),
+    ''' and the windows seen are returned in order.
+    ''' </summary>
+    Public Shared Function WithDialogs(ByVal action As Action, ByVal answer As Func(Of Form, Boolean)) As List(Of Form)
+        Dim seen As New List(Of Form)
+        Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If known.Contains(f) OrElse Not f.Visible Then Continue For
+                                       If f.GetType().Name = "WaitWindow" Then Continue For
+                                       known.Add(f)
+                                       seen.Add(f)
+                                       If Not answer(f) Then f.Close()
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    ''' <summary>Clicks the button of a message box or dialog whose text starts with one of the texts.</summary>
+    Public Shared Function ClickButton(ByVal f As Form, ParamArray texts As String()) As Boolean
+        For Each c In AllControls(f).OfType(Of Button)()
+            If texts.Any(Function(t) c.Text.Replace("&", "").StartsWith(t)) Then
+                c.PerformClick()
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    Public Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Dim list As New List(Of Control)
+        For Each c As Control In parent.Controls
+            list.Add(c)
+            list.AddRange(AllControls(c))
+        Next
+        Return list
+    End Function
+
+    ''' <summary>All text shown in a window (labels, list items), to read a message box or the error list.</summary>
+    Public Shared Function ShownText(ByVal f As Form) As String
+        Dim sb As New StringBuilder(f.Text)
+        For Each c In AllControls(f)
+            If TypeOf c Is ListBox Then
+                For Each item In CType(c, ListBox).Items
+                    sb.AppendLine(item.ToString())
+                Next
+            ElseIf Not TypeOf c Is Button Then
+                sb.AppendLine(c.Text)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
+
+End Class
