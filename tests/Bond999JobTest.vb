@@ -3,25 +3,157 @@ Imports CalviRex
 
 <Collection("Forms")>
 Public Class Bond999JobTest
+    Implements IDisposable
+
+    Private ReadOnly _root As String = FormTestHelper.NewDataRoot()
+    Private ReadOnly _frm As Bond999
+
+    Public Sub New()
+        _frm = FormTestHelper.OpenEditor()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _frm.SharedInfo.MyExHandler = Nothing
+        If Not _frm.IsDisposed Then _frm.Dispose()
+    End Sub
+
+    Private Sub Extract(ByVal text As String)
+        _frm.txtImport.Text = FormTestHelper.WriteCsv(_root, "sample.csv", text)
+        _frm.btnFnc21.PerformClick()
+    End Sub
+
+    Private Function GridText() As String
+        Return String.Join("/", _frm.dgvCsv.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow) _
+            .Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value)))))
+    End Function
+
+    Private Function Answer(ByVal action As Action, ParamArray buttons As String()) As List(Of String)
+        Return FormTestHelper.WithDialogs(action, Function(f) FormTestHelper.ClickButton(f, buttons))
+    End Function
 
     <Fact>
-    Public Sub ExtractThenOutputWritesQuotedResultFile()
-        Dim root = FormTestHelper.NewDataRoot()
-        Dim csv = FormTestHelper.WriteCsv(root, "sample.csv", "名前,住所" & vbCrLf & "山田,""東京,千代田""" & vbCrLf)
-        Dim frm = FormTestHelper.OpenEditor()
-        Try
-            frm.txtImport.Text = csv
-            frm.btnFnc21.PerformClick()
-            Assert.Equal(2, frm.dgvCsv.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
-            Assert.Equal("1", frm.dgvCsv.Columns(0).HeaderText)
-            Dim seen = FormTestHelper.WithDialogs(Sub() frm.btnFnc01.PerformClick(),
-                                                  Function(f) FormTestHelper.ClickButton(f, "はい", "Yes", "OK"))
-            Dim result = Path.Combine(root, "【結果】sample.csv")
-            Assert.True(File.Exists(result), String.Join("|", seen.Select(Function(f) FormTestHelper.ShownText(f))))
-            Assert.Equal("""名前"",""住所""" & vbCrLf & """山田"",""東京,千代田""" & vbCrLf, File.ReadAllText(result, FormTestHelper.Sjis))
-        Finally
-            frm.Dispose()
-        End Try
+    Public Sub StartOpensTheFileAreaWithTheVersion()
+        Assert.Equal(My.Application.Info.Version.ToString(), _frm.lblVersion.Text)
+        Assert.True(_frm.pnlHead.Enabled)
+        Assert.False(_frm.pnlBody.Enabled)
+        Assert.True(_frm.btnFnc21.Enabled)
+        Assert.False(_frm.btnFnc01.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ExtractFillsTheGridAndMovesToTheBody()
+        Extract("名前,住所" & vbCrLf & "山田,""東京,千代田""" & vbCrLf)
+        Assert.Equal("名前,住所/山田,東京,千代田", GridText())
+        Assert.Equal(New String() {"1", "2"}, _frm.dgvCsv.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText).ToArray())
+        Assert.False(_frm.pnlHead.Enabled)
+        Assert.True(_frm.pnlBody.Enabled)
+        Assert.True(_frm.btnFnc01.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ExtractedPathComesBackAtTheNextStartAndAfterClear()
+        Extract("a,b" & vbCrLf)
+        Dim path = _frm.txtImport.Text
+        Using second = FormTestHelper.OpenEditor()
+            second.SharedInfo.MyExHandler = Nothing
+            Assert.Equal(path, second.txtImport.Text)
+        End Using
+        _frm.btnFnc09.PerformClick()
+        Assert.True(_frm.pnlHead.Enabled)
+        _frm.txtImport.Text = "other"
+        _frm.btnFnc09.PerformClick()
+        Assert.Equal(path, _frm.txtImport.Text)
+    End Sub
+
+    <Fact>
+    Public Sub OutputWritesEveryFieldQuotedBesideTheInput()
+        Extract("名前,住所" & vbCrLf & "山田,""東京,""""千代田""""""" & vbCrLf)
+        Dim seen = Answer(Sub() _frm.btnFnc01.PerformClick(), "はい", "Yes", "OK")
+        Assert.Equal(2, seen.Count)
+        Dim result = Path.Combine(_root, "【結果】sample.csv")
+        Assert.Equal("""名前"",""住所""" & vbCrLf & """山田"",""東京,""""千代田""""""" & vbCrLf,
+                     File.ReadAllText(result, FormTestHelper.Sjis))
+    End Sub
+
+    <Fact>
+    Public Sub OutputStopsWhenTheQuestionIsAnsweredNo()
+        Extract("a" & vbCrLf)
+        Answer(Sub() _frm.btnFnc01.PerformClick(), "いいえ", "No")
+        Assert.False(File.Exists(Path.Combine(_root, "【結果】sample.csv")))
+    End Sub
+
+    <Fact>
+    Public Sub ControlCharacterSearchMarksCellsAndListsThem()
+        Extract("ab,c" & ChrW(9) & "d" & vbCrLf & "e" & ChrW(1) & ",f" & vbCrLf)
+        Dim seen = Answer(Sub() _frm.btnFnc04.PerformClick(), "閉じる")
+        Assert.Single(seen)
+        Dim text = seen(0)
+        Assert.Contains("行:1 列:2 文字の場所:2 文字コード:9", text)
+        Assert.Contains("行:2 列:1 文字の場所:2 文字コード:1", text)
+        Assert.Equal(Color.Red, _frm.dgvCsv(1, 0).Style.BackColor)
+        Assert.NotEqual(Color.Red, _frm.dgvCsv(0, 0).Style.BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub ControlCharacterSearchShowsNothingForACleanFile()
+        Extract("a,b" & vbCrLf)
+        Assert.Empty(Answer(Sub() _frm.btnFnc04.PerformClick(), "閉じる"))
+    End Sub
+
+    <Fact>
+    Public Sub RowsAndColumnsAreAddedDeletedAndRenumbered()
+        Extract("a,b,c" & vbCrLf & "d,e,f" & vbCrLf)
+        _frm.dgvCsv.CurrentCell = _frm.dgvCsv(1, 1)
+        _frm.btnFnc05.PerformClick()
+        Assert.Equal("a,b,c/,,/d,e,f", GridText())
+        _frm.dgvCsv.CurrentCell = _frm.dgvCsv(0, 1)
+        _frm.btnFnc06.PerformClick()
+        Assert.Equal("a,b,c/d,e,f", GridText())
+        _frm.dgvCsv.CurrentCell = _frm.dgvCsv(1, 0)
+        _frm.btnFnc08.PerformClick()
+        Assert.Equal("a,c/d,f", GridText())
+        Assert.Equal(New String() {"1", "2"}, _frm.dgvCsv.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ColumnSortCheckBoxTurnsSortingOnAndOff()
+        Extract("a,b" & vbCrLf)
+        _frm.chkColumnSort.Checked = True
+        Assert.All(_frm.dgvCsv.Columns.Cast(Of DataGridViewColumn)(), Sub(c) Assert.Equal(DataGridViewColumnSortMode.Automatic, c.SortMode))
+        _frm.chkColumnSort.Checked = False
+        Assert.All(_frm.dgvCsv.Columns.Cast(Of DataGridViewColumn)(), Sub(c) Assert.Equal(DataGridViewColumnSortMode.NotSortable, c.SortMode))
+    End Sub
+
+    <Fact>
+    Public Sub ExitClosesTheWindow()
+        _frm.btnFnc12.PerformClick()
+        Assert.False(_frm.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ToolStripMovesAndDeletesRows()
+        Extract("a" & vbCrLf & "b" & vbCrLf & "c" & vbCrLf)
+        Dim strip = _frm.tsgLog
+        Dim button = Function(name As String) FormTestHelper.AllControls(strip).OfType(Of ToolStrip)().First().Items(name)
+        button("tsbNext").PerformClick()
+        button("tsbNext").PerformClick()
+        button("tsbPrevious").PerformClick()
+        Assert.Equal(1, _frm.dgvCsv.CurrentCell.RowIndex)
+        Answer(Sub() button("tsbDelete").PerformClick(), "はい", "Yes")
+        Assert.Equal("a/c", GridText())
+        button("tsbFirst").PerformClick()
+        Assert.Equal(0, _frm.dgvCsv.CurrentCell.RowIndex)
+        button("tsbLast").PerformClick()
+        Assert.Equal(_frm.dgvCsv.Rows.Count - 1, _frm.dgvCsv.CurrentCell.RowIndex)
+    End Sub
+
+    <Fact>
+    Public Sub AnErrorInAButtonHandlerIsLoggedAndShown()
+        _frm.txtImport.Text = Path.Combine(_root, "missing.csv")
+        Dim seen = Answer(Sub() FormTestHelper.UserClick(_frm.btnFnc21), "OK")
+        Assert.Equal("エラー", Assert.Single(seen).Trim())
+        Dim log = File.ReadAllText(_frm.SharedInfo.GetAppDataRoot() & "\NorrotoSystemError.log")
+        Assert.Contains("FileNotFoundException", log)
     End Sub
 
 End Class

@@ -39,10 +39,10 @@ Public Class FormTestHelper
 
     ''' <summary>
     ''' Runs the action; every modal window it opens is handed to answer (its buttons are clicked there),
-    ''' and the windows seen are returned in order.
+    ''' and the text each window showed is returned in order.
     ''' </summary>
-    Public Shared Function WithDialogs(ByVal action As Action, ByVal answer As Func(Of Form, Boolean)) As List(Of Form)
-        Dim seen As New List(Of Form)
+    Public Shared Function WithDialogs(ByVal action As Action, ByVal answer As Func(Of Form, Boolean)) As List(Of String)
+        Dim seen As New List(Of String)
         Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
@@ -50,7 +50,7 @@ Public Class FormTestHelper
                                        If known.Contains(f) OrElse Not f.Visible Then Continue For
                                        If f.GetType().Name = "WaitWindow" Then Continue For
                                        known.Add(f)
-                                       seen.Add(f)
+                                       seen.Add(ShownText(f))
                                        If Not answer(f) Then f.Close()
                                    Next
                                End Sub
@@ -63,6 +63,24 @@ Public Class FormTestHelper
         End Try
         Return seen
     End Function
+
+    ''' <summary>
+    ''' Clicks the button as the mouse does: the click goes through the window procedure, so an
+    ''' exception in a Click handler reaches Application.ThreadException as in the running program.
+    ''' </summary>
+    Public Shared Sub UserClick(ByVal target As Control)
+        Dim xplat = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Dim post = xplat.GetMethods(Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public) _
+                        .First(Function(m) m.Name = "PostMessage")
+        Dim msgType = post.GetParameters()(1).ParameterType
+        Dim pos = New IntPtr(&H50005)
+        post.Invoke(Nothing, New Object() {target.Handle, [Enum].ToObject(msgType, &H201), New IntPtr(1), pos})
+        post.Invoke(Nothing, New Object() {target.Handle, [Enum].ToObject(msgType, &H202), IntPtr.Zero, pos})
+        For i = 1 To 10
+            Application.DoEvents()
+            Threading.Thread.Sleep(30)
+        Next
+    End Sub
 
     ''' <summary>Clicks the button of a message box or dialog whose text starts with one of the texts.</summary>
     Public Shared Function ClickButton(ByVal f As Form, ParamArray texts As String()) As Boolean

@@ -302,6 +302,10 @@ Public Class Bond999
             ' has already been freed. So the names stay unique while they are rewritten.
             csvRecords.Columns.Item(i).ColumnName = (i + 1).ToString()
         Next
+        ' Mono's DataGridView does not regenerate its columns when the bound table's columns change,
+        ' so the table is bound again, as the grid on .NET does by itself.
+        dgvCsv.DataSource = Nothing
+        dgvCsv.DataSource = csvRecords
     End Sub
 End Class
 End Namespace

@@ -1506,7 +1506,13 @@ Namespace Norroto.West.Core.Forms
                         Return False
                     End If
                 End If
-                Me.Rows.RemoveAt(index)
+                If Me.DataSource IsNot Nothing Then
+                    ' Mono's DataGridView does not remove a bound row from its data source, so the
+                    ' row is removed through the currency manager, as the grid on .NET does.
+                    CType(Me.BindingContext(Me.DataSource, Me.DataMember), CurrencyManager).RemoveAt(index)
+                Else
+                    Me.Rows.RemoveAt(index)
+                End If
                 If isEvent Then
                     Dim removedE As New DataGridViewRowEventArgs(removeRow)
                     ' Likewise only the base class raises UserDeletedRow here.
