@@ -41,6 +41,18 @@ Public Class Bond999JobTest
     End Sub
 
     <Fact>
+    Public Sub ChangeOpensTheFileDialogAndPutsThePathInTheField()
+        Dim csv = FormTestHelper.WriteCsv(_root, "chosen.csv", "a" & vbCrLf)
+        FormTestHelper.WithDialogs(Sub() _frm.btnImport.PerformClick(),
+                                   Function(f)
+                                       Dim label = FormTestHelper.AllControls(f).OfType(Of Label)().First(Function(l) l.Text.StartsWith("File name"))
+                                       FormTestHelper.AllControls(f).OfType(Of ComboBox)().First(Function(c) Math.Abs(c.Top - label.Top) < 10).Text = csv
+                                       Return FormTestHelper.ClickButton(f, "Open", "開く")
+                                   End Function)
+        Assert.Equal(csv, _frm.txtImport.Text)
+    End Sub
+
+    <Fact>
     Public Sub ExtractFillsTheGridAndMovesToTheBody()
         Extract("名前,住所" & vbCrLf & "山田,""東京,千代田""" & vbCrLf)
         Assert.Equal("名前,住所/山田,東京,千代田", GridText())
@@ -80,6 +92,18 @@ Public Class Bond999JobTest
         Extract("a" & vbCrLf)
         Answer(Sub() _frm.btnFnc01.PerformClick(), "いいえ", "No")
         Assert.False(File.Exists(Path.Combine(_root, "【結果】sample.csv")))
+    End Sub
+
+    <Fact>
+    Public Sub CharacterCodeDetectionShowsNameAndCodePage()
+        Dim text = String.Concat(Enumerable.Repeat("お届け先マスタ,東京都千代田区丸の内一丁目,電話番号" & vbCrLf, 8))
+        _frm.txtImport.Text = Path.Combine(_root, "utf8.csv")
+        File.WriteAllText(_frm.txtImport.Text, text, New Text.UTF8Encoding(False))
+        Dim shown = Answer(Sub() _frm.btnFnc03.PerformClick(), "OK")
+        Assert.Contains("[コードページ] : 65001", Assert.Single(shown))
+        _frm.txtImport.Text = Path.Combine(_root, "missing.csv")
+        shown = Answer(Sub() _frm.btnFnc03.PerformClick(), "閉じる")
+        Assert.Contains("ファイルが存在しません", Assert.Single(shown))
     End Sub
 
     <Fact>
@@ -148,10 +172,28 @@ Public Class Bond999JobTest
     End Sub
 
     <Fact>
+    Public Sub ToolStripExportsTheGridToTheChosenFile()
+        Extract("名前,住所" & vbCrLf & "山田,東京" & vbCrLf)
+        Dim target = Path.Combine(_root, "export.csv")
+        Dim strip = FormTestHelper.AllControls(_frm.tsgLog).OfType(Of ToolStrip)().First()
+        Dim seen = FormTestHelper.WithDialogs(Sub() strip.Items("tsbSaveCsv").PerformClick(),
+                                              Function(f)
+                                                  Dim label = FormTestHelper.AllControls(f).OfType(Of Label)().FirstOrDefault(Function(l) l.Text.StartsWith("File name"))
+                                                  If label IsNot Nothing Then
+                                                      FormTestHelper.AllControls(f).OfType(Of ComboBox)().First(Function(c) Math.Abs(c.Top - label.Top) < 10).Text = target
+                                                  End If
+                                                  Return FormTestHelper.ClickButton(f, "Save", "保存", "OK")
+                                              End Function)
+        Assert.Equal(2, seen.Count)
+        Assert.Equal("""1"",""2""" & vbCrLf & """名前"",""住所""" & vbCrLf & """山田"",""東京""" & vbCrLf,
+                     File.ReadAllText(target, FormTestHelper.Sjis))
+    End Sub
+
+    <Fact>
     Public Sub AnErrorInAButtonHandlerIsLoggedAndShown()
         _frm.txtImport.Text = Path.Combine(_root, "missing.csv")
         Dim seen = Answer(Sub() FormTestHelper.UserClick(_frm.btnFnc21), "OK")
-        Assert.Equal("エラー", Assert.Single(seen).Trim())
+        Assert.Contains("missing.csv", Assert.Single(seen))
         Dim log = File.ReadAllText(_frm.SharedInfo.GetAppDataRoot() & "\NorrotoSystemError.log")
         Assert.Contains("FileNotFoundException", log)
     End Sub

@@ -43,13 +43,20 @@ Public Class FormTestHelper
     ''' </summary>
     Public Shared Function WithDialogs(ByVal action As Action, ByVal answer As Func(Of Form, Boolean)) As List(Of String)
         Dim seen As New List(Of String)
-        Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim before As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim answered As New Dictionary(Of Form, Integer)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If known.Contains(f) OrElse Not f.Visible Then Continue For
+                                       If before.Contains(f) OrElse Not f.Visible Then Continue For
                                        If f.GetType().Name = "WaitWindow" Then Continue For
-                                       known.Add(f)
+                                       If answered.ContainsKey(f) Then
+                                           ' A window that the answer did not close is closed after a while.
+                                           answered(f) += 1
+                                           If answered(f) > 20 Then f.Close()
+                                           Continue For
+                                       End If
+                                       answered.Add(f, 0)
                                        seen.Add(ShownText(f))
                                        If Not answer(f) Then f.Close()
                                    Next
@@ -105,6 +112,9 @@ Public Class FormTestHelper
     ''' <summary>All text shown in a window (labels, list items), to read a message box or the error list.</summary>
     Public Shared Function ShownText(ByVal f As Form) As String
         Dim sb As New StringBuilder(f.Text)
+        ' Mono's message box draws its text itself and keeps it in a field.
+        Dim boxText = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If boxText IsNot Nothing Then sb.AppendLine().Append(boxText.GetValue(f))
         For Each c In AllControls(f)
             If TypeOf c Is ListBox Then
                 For Each item In CType(c, ListBox).Items
