@@ -33,6 +33,8 @@ Public Class Bond999JobTest
 
     <Fact>
     Public Sub StartOpensTheFileAreaWithTheVersion()
+        Assert.True(Directory.Exists(Path.Combine(_root, "GaldenexSystem", "SlipPrintSystem", "UserSetting")))
+        Assert.True(Directory.Exists(Path.Combine(_root, "GaldenexSystem", "SlipPrintSystem", "MasterPack")))
         Assert.Equal(My.Application.Info.Version.ToString(), _frm.lblVersion.Text)
         Assert.True(_frm.pnlHead.Enabled)
         Assert.False(_frm.pnlBody.Enabled)

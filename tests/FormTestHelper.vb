@@ -26,6 +26,8 @@ Public Class FormTestHelper
 
     ''' <summary>The form built and shown as MainModule.Main builds it.</summary>
     Public Shared Function OpenEditor() As Bond999
+        GetType(Bond999).Assembly.GetType("CalviRex.MainModule") _
+            .GetMethod("FirstAppSetup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
         Dim sharedInfo As New SharedInformation
         sharedInfo.MyExHandler = New Errors.ExceptionHandlerEx
         sharedInfo.MyExHandler.IsExportLog = True
