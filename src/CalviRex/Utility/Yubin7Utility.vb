@@ -278,8 +278,10 @@ Public Shared Function GetZipDecision( _
     ' --------------------------------------------------------------------------------
     ' - 戻値 ： strAddress 以外のデータは分割した結果
     ' --------------------------------------------------------------------------------
+    ' The address is passed ByVal: Mono copies a VBByRefStr back by its length in characters,
+    ' which cuts multi-byte (UTF-8) text and throws. The library does not rewrite it.
     <DllImport("advzip", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> _
-    Public Shared Function Yubin7JisCode(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef szAddress As String, _
+    Public Shared Function Yubin7JisCode(ByVal szAddress As String, _
                                ByVal szJis5Code As StringBuilder, _
                                ByVal szZip7Code As StringBuilder, _
                                ByVal szBarCode As StringBuilder) _
@@ -296,10 +298,11 @@ Public Shared Function GetZipDecision( _
     ' --------------------------------------------------------------------------------
     ' - 戻値 ： 成功した場合は 1 成功しない場合は 0 
     ' --------------------------------------------------------------------------------
+    ' The names are passed ByVal for the same reason as Yubin7JisCode's address.
     <DllImport("advzip", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> _
     Public Shared Function GetCmpCode(ByVal fFindFirst As Integer, _
-            <MarshalAs(UnmanagedType.VBByRefStr)> ByRef strSrcCmpName As String, _
-            <MarshalAs(UnmanagedType.VBByRefStr)> ByRef strBaseCity As String, _
+            ByVal strSrcCmpName As String, _
+            ByVal strBaseCity As String, _
             ByVal intMode As Integer, _
             ByVal strZip5 As StringBuilder, _
             ByVal strZip7 As StringBuilder, _
