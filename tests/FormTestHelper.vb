@@ -122,6 +122,10 @@ Public Class FormTestHelper
                 For Each item In CType(c, ListBox).Items
                     sb.AppendLine(item.ToString())
                 Next
+            ElseIf TypeOf c Is ToolStrip Then
+                For Each item As ToolStripItem In CType(c, ToolStrip).Items
+                    sb.AppendLine(item.Text)
+                Next
             ElseIf Not TypeOf c Is Button Then
                 sb.AppendLine(c.Text)
             End If

@@ -95,20 +95,25 @@ Namespace Norroto.West.Core.Print
                 _cmbPaperSource.Items.Add(New ItemPair(p.SourceName, p.RawKind, p.Kind))
             Next
             Dim defaults = ps.DefaultPageSettings
-            SelectItem(_cmbPaperSize, SettingModePaperSize, defaults.PaperSize.RawKind, ProgramPaperSize, _setting.MyPaperSize)
-            SelectItem(_cmbPaperSource, SettingModePaperSource, defaults.PaperSource.RawKind, ProgramPaperSource, _setting.MyPaperSource)
+            SelectItem(_cmbPaperSize, SettingModePaperSize, New ItemPair(defaults.PaperSize.PaperName, defaults.PaperSize.RawKind, 0), ProgramPaperSize, New ItemPair(_setting.MyPaperSizeName, _setting.MyPaperSize, 0))
+            SelectItem(_cmbPaperSource, SettingModePaperSource, New ItemPair(defaults.PaperSource.SourceName, defaults.PaperSource.RawKind, 0), ProgramPaperSource, New ItemPair(_setting.MyPaperSourceName, _setting.MyPaperSource, 0))
         End Sub
 
-        Private Sub SelectItem(ByVal cmb As ComboBox, ByVal mode As PrintSettingType, ByVal defaultRawKind As Integer, ByVal programKind As Integer, ByVal savedRawKind As Integer)
+        ''' <summary>
+        ''' モードに従って選び、該当がなければプリンタの既定(名前とRawKind、名前、RawKindの順に一致するもの)を選びます。
+        ''' </summary>
+        Private Sub SelectItem(ByVal cmb As ComboBox, ByVal mode As PrintSettingType, ByVal printerDefault As ItemPair, ByVal programKind As Integer, ByVal saved As ItemPair)
             Dim items = cmb.Items.Cast(Of ItemPair)().ToList()
             Dim item As ItemPair = Nothing
             Select Case mode
                 Case PrintSettingType.Program
                     item = items.FirstOrDefault(Function(i) i.Kind = programKind)
                 Case PrintSettingType.UserSelect
-                    item = items.FirstOrDefault(Function(i) i.RawKind = savedRawKind)
+                    item = items.FirstOrDefault(Function(i) i.Name = saved.Name AndAlso i.RawKind = saved.RawKind)
             End Select
-            If item Is Nothing Then item = items.FirstOrDefault(Function(i) i.RawKind = defaultRawKind)
+            If item Is Nothing Then item = items.FirstOrDefault(Function(i) i.Name = printerDefault.Name AndAlso i.RawKind = printerDefault.RawKind)
+            If item Is Nothing Then item = items.FirstOrDefault(Function(i) i.Name = printerDefault.Name)
+            If item Is Nothing Then item = items.FirstOrDefault(Function(i) i.RawKind = printerDefault.RawKind)
             If item Is Nothing Then item = items.FirstOrDefault()
             cmb.SelectedItem = item
             cmb.Enabled = (mode = PrintSettingType.UserSelect)
