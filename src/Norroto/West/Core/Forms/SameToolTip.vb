@@ -340,15 +340,18 @@ Namespace Norroto.West.Core.Forms
                 End Using
 
                 '正しいリージョンを取得してセットする
-                Using popupRegion As New Region(borcolBalloonPath)
-                    Using sdwRegion As New Region(sdwBalloonPath)
-                        ' The window region is the balloon united with its shadow, so the shadow
-                        ' stays visible and every other pixel of the 1000 x 1000 form is excluded
-                        ' from the window.
-                        popupRegion.Union(sdwRegion)
-                        _popupForm.Region = popupRegion
-                    End Using
+                ' The form keeps using its region (Mono paints through it), so the region set here
+                ' is disposed only when the next one replaces it.
+                Dim popupRegion As New Region(borcolBalloonPath)
+                Dim oldRegion As Region = _popupForm.Region
+                Using sdwRegion As New Region(sdwBalloonPath)
+                    ' The window region is the balloon united with its shadow, so the shadow
+                    ' stays visible and every other pixel of the 1000 x 1000 form is excluded
+                    ' from the window.
+                    popupRegion.Union(sdwRegion)
+                    _popupForm.Region = popupRegion
                 End Using
+                If oldRegion IsNot Nothing Then oldRegion.Dispose()
             End With
         End Sub
 
