@@ -20,6 +20,7 @@ Public Class ControlsForm
 
     Public Sub New()
         Me.SuspendLayout()
+        Me.Name = "ControlsForm"
         txtNum.Name = "txtNum"
         txtNum.ControlSetting.ViewItemName = "数量"
         txtNum.IsMustInput = True

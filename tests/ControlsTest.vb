@@ -1,4 +1,8 @@
+Imports System.IO
 Imports CalviRex.MyApplication
+Imports Norroto.West.Core.EnumType
+Imports Norroto.West.Core.Forms
+Imports CalviRex.Forms
 
 <Collection("Forms")>
 Public Class ControlsTest
@@ -6,21 +10,30 @@ Public Class ControlsTest
 
     Private ReadOnly _root As String = FormTestHelper.NewDataRoot()
     Private ReadOnly _frm As New ControlsForm
+    Private ReadOnly _errors As New List(Of Exception)
+    Private ReadOnly _onError As Threading.ThreadExceptionEventHandler = Sub(s, e) _errors.Add(e.Exception)
 
     Public Sub New()
+        AddHandler Application.ThreadException, _onError
         _frm.SharedInfo = New SharedInformation
-        IO.Directory.CreateDirectory(_frm.SharedInfo.GetUserSettingPath())
+        Directory.CreateDirectory(_frm.SharedInfo.GetUserSettingPath())
         _frm.Show()
         Application.DoEvents()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         _frm.Dispose()
+        RemoveHandler Application.ThreadException, _onError
+        Assert.Empty(_errors)
     End Sub
 
     Private Function Errors() As String
-        Dim shown = FormTestHelper.WithDialogs(Sub() _frm.MyErrorShow(), Function(f) FormTestHelper.ClickButton(f, "閉じる"))
-        Return String.Join("|", shown)
+        Return String.Join("|", FormTestHelper.WithDialogs(Sub() _frm.MyErrorShow(), Function(f) FormTestHelper.ClickButton(f, "閉じる")))
+    End Function
+
+    Private Shared Function Check(ByVal txt As TextBoxEx, ByVal value As String) As Boolean
+        txt.Text = value
+        Return txt.ErrorCheck()
     End Function
 
     <Fact>
@@ -28,10 +41,107 @@ Public Class ControlsTest
         _frm.MyErrorClear()
         Assert.False(_frm.MyErrorCheck(_frm))
         Dim text = Errors()
-        Assert.Contains("[ 数量 ]", text)
+        Assert.Contains("必須入力です。値を入力してください。[ 数量 ]", text)
         Assert.Contains("[ 区分 ]", text)
         Assert.Contains("[ 対象 ]", text)
         Assert.DoesNotContain("[ 日付 ]", text)
+        Assert.Contains("必須入力です。", _frm.MyErrProvider.GetError(_frm.txtNum))
+    End Sub
+
+    <Fact>
+    Public Sub EnterChecksFormatsAndMovesToTheNextControl()
+        FormTestHelper.UserType(_frm.txtDate, "20261215")
+        FormTestHelper.UserKey(_frm.txtDate, Keys.Enter)
+        Assert.Same(_frm.txtZip, _frm.ActiveControl)
+        Assert.Equal("2026/12/15", _frm.txtDate.Text)
+        FormTestHelper.UserType(_frm.txtZip, "1a234567")
+        Assert.Equal("123-4567", _frm.txtZip.Text)
+        FormTestHelper.UserType(_frm.txtDate, "")
+        Assert.Equal(8, _frm.txtDate.TextLength)
+        FormTestHelper.UserType(_frm.txtNum, "")
+        Assert.Equal("2026/12/15", _frm.txtDate.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ShortCutDateTakesTodaysYearAndMonth()
+        FormTestHelper.UserType(_frm.txtDate, "05")
+        FormTestHelper.UserKey(_frm.txtDate, Keys.Enter)
+        Assert.Equal(Date.Today.ToString("yyyy/MM/") & "05", _frm.txtDate.Text)
+    End Sub
+
+    <Fact>
+    Public Sub NumericChecksSignAndDigits()
+        Assert.True(Check(_frm.txtNum, "-12.5"))
+        Assert.False(Check(_frm.txtNum, "1234"))
+        Assert.False(Check(_frm.txtNum, "1.25"))
+        Assert.False(Check(_frm.txtNum, ""))
+        FormTestHelper.UserType(_frm.txtNum, "a-1x.5")
+        Assert.Equal("-1.5", _frm.txtNum.Text)
+    End Sub
+
+    <Theory>
+    <InlineData(TextBoxExBase.ErrorCheckTypeList.Number, "0123", "12a")>
+    <InlineData(TextBoxExBase.ErrorCheckTypeList.NarrowChar, "abc1", "abｃ")>
+    <InlineData(TextBoxExBase.ErrorCheckTypeList.WideChar, "あいう", "あiう")>
+    <InlineData(TextBoxExBase.ErrorCheckTypeList.LowerNarrowChar, "abc", "aBc")>
+    <InlineData(TextBoxExBase.ErrorCheckTypeList.UpperNarrowChar, "ABC", "AbC")>
+    <InlineData(TextBoxExBase.ErrorCheckTypeList.DateYYYYMMDD, "2024/02/29", "2023/02/29")>
+    <InlineData(TextBoxExBase.ErrorCheckTypeList.DateYYYYMM, "2024/12", "2024/13")>
+    <InlineData(TextBoxExBase.ErrorCheckTypeList.DateYYMMDD, "24/12/31", "24/12/32")>
+    <InlineData(TextBoxExBase.ErrorCheckTypeList.DateMMDD, "12/31", "13/01")>
+    Public Sub EachCheckTypeTellsGoodFromBad(ByVal type As TextBoxExBase.ErrorCheckTypeList, ByVal good As String, ByVal bad As String)
+        _frm.txtLinked.ErrorCheckType = type
+        Assert.True(Check(_frm.txtLinked, good))
+        Assert.False(Check(_frm.txtLinked, bad))
+    End Sub
+
+    <Fact>
+    Public Sub PathChecksLookAtTheFileSystem()
+        Dim file = FormTestHelper.WriteCsv(_root, "a.csv", "x")
+        _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.FilePath
+        Assert.True(Check(_frm.txtLinked, file))
+        Assert.False(Check(_frm.txtLinked, Path.Combine(_root, "none.csv")))
+        _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.SaveFilePath
+        Assert.True(Check(_frm.txtLinked, Path.Combine(_root, "new.csv")))
+        Assert.False(Check(_frm.txtLinked, Path.Combine(_root, "none", "new.csv")))
+        _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.DirectoryPath
+        Assert.True(Check(_frm.txtLinked, _root))
+        Assert.False(Check(_frm.txtLinked, file))
+    End Sub
+
+    <Fact>
+    Public Sub RangeAndMinimumLength()
+        _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.Number
+        _frm.txtLinked.RangeMinValue = "10"
+        _frm.txtLinked.RangeMaxValue = "20"
+        _frm.txtLinked.RangeCheckType = TextBoxExBase.RangeCheckTypeList.OverToDown
+        Assert.True(Check(_frm.txtLinked, "10"))
+        Assert.False(Check(_frm.txtLinked, "20"))
+        Assert.False(Check(_frm.txtLinked, "9"))
+        _frm.txtLinked.RangeMinValue = ""
+        _frm.txtLinked.RangeMaxValue = ""
+        _frm.txtLinked.MinLength = 3
+        Assert.False(Check(_frm.txtLinked, "12"))
+        Assert.True(Check(_frm.txtLinked, "123"))
+    End Sub
+
+    <Fact>
+    Public Sub ShiftJisByteLimitStopsTypingAndCutsPastes()
+        FormTestHelper.UserType(_frm.txtSjis, "あいう")
+        Assert.Equal("あい", _frm.txtSjis.Text)
+        _frm.txtSjis.Text = "aあいう"
+        Assert.Equal("aあ", _frm.txtSjis.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ValueIsRememberedWhenItPassesAndComesBackOnClear()
+        _frm.txtMemory.Text = "remembered"
+        Assert.True(_frm.txtMemory.ErrorCheck())
+        _frm.txtMemory.Text = "other"
+        _frm.MyControlClear(_frm)
+        Assert.Equal("remembered", _frm.txtMemory.Text)
+        Assert.Contains("ControlsForm.txtMemory", File.ReadAllText(_frm.SharedInfo.ControlValueManagementPath))
+        Assert.Equal("", _frm.txtNum.Text)
     End Sub
 
 End Class

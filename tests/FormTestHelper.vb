@@ -4,7 +4,8 @@ Imports CalviRex
 Imports CalviRex.MyApplication
 
 ''' <summary>
-''' Builds the editor as MainModule does and answers the modal windows it opens.
+''' Builds the editor as MainModule does, feeds user input through the message loop and answers the
+''' modal windows that open.
 ''' </summary>
 Public Class FormTestHelper
 
@@ -74,21 +75,42 @@ Public Class FormTestHelper
     End Function
 
     ''' <summary>
-    ''' Clicks the button as the mouse does: the click goes through the window procedure, so an
-    ''' exception in a Click handler reaches Application.ThreadException as in the running program.
+    ''' Posts window messages to the control and lets the message loop run them, as the user's input
+    ''' arrives: they go through the window procedure, so an exception in a handler reaches
+    ''' Application.ThreadException as in the running program.
     ''' </summary>
-    Public Shared Sub UserClick(ByVal target As Control)
+    Public Shared Sub PostInput(ByVal target As Control, ParamArray messages As Integer()())
         Dim xplat = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
         Dim post = xplat.GetMethods(Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public) _
                         .First(Function(m) m.Name = "PostMessage")
         Dim msgType = post.GetParameters()(1).ParameterType
-        Dim pos = New IntPtr(&H50005)
-        post.Invoke(Nothing, New Object() {target.Handle, [Enum].ToObject(msgType, &H201), New IntPtr(1), pos})
-        post.Invoke(Nothing, New Object() {target.Handle, [Enum].ToObject(msgType, &H202), IntPtr.Zero, pos})
+        For Each m In messages
+            post.Invoke(Nothing, New Object() {target.Handle, [Enum].ToObject(msgType, m(0)), New IntPtr(m(1)), New IntPtr(m(2))})
+        Next
         For i = 1 To 10
             Application.DoEvents()
-            Threading.Thread.Sleep(30)
+            Threading.Thread.Sleep(20)
         Next
+    End Sub
+
+    ''' <summary>Clicks as the mouse does.</summary>
+    Public Shared Sub UserClick(ByVal target As Control)
+        PostInput(target, {&H201, 1, &H50005}, {&H202, 0, &H50005})
+    End Sub
+
+    ''' <summary>Types the characters into the control, which gets the focus first.</summary>
+    Public Shared Sub UserType(ByVal target As Control, ByVal text As String)
+        target.Focus()
+        PostInput(target, text.Select(Function(c) New Integer() {&H102, AscW(c), 1}).ToArray())
+    End Sub
+
+    ''' <summary>Presses and releases a key (Enter, F5, ...) on the control.</summary>
+    Public Shared Sub UserKey(ByVal target As Control, ByVal key As Keys)
+        Dim messages As New List(Of Integer())
+        messages.Add({&H100, CInt(key), 1})
+        If key = Keys.Enter Then messages.Add({&H102, 13, 1})
+        messages.Add({&H101, CInt(key), 1})
+        PostInput(target, messages.ToArray())
     End Sub
 
     ''' <summary>Clicks the button of a message box or dialog whose text starts with one of the texts.</summary>
@@ -111,7 +133,7 @@ Public Class FormTestHelper
         Return list
     End Function
 
-    ''' <summary>All text shown in a window (labels, list items), to read a message box or the error list.</summary>
+    ''' <summary>All text shown in a window (labels, list items, tool strip items), to read a message box or the error list.</summary>
     Public Shared Function ShownText(ByVal f As Form) As String
         Dim sb As New StringBuilder(f.Text)
         ' Mono's message box draws its text itself and keeps it in a field.
