@@ -56,9 +56,11 @@ Public Class ControlsTest
         Assert.Equal("2026/12/15", _frm.txtDate.Text)
         FormTestHelper.UserType(_frm.txtZip, "1a234567")
         Assert.Equal("123-4567", _frm.txtZip.Text)
-        FormTestHelper.UserType(_frm.txtDate, "")
-        Assert.Equal(8, _frm.txtDate.TextLength)
-        FormTestHelper.UserType(_frm.txtNum, "")
+        FormTestHelper.UserClick(_frm.txtDate)
+        Assert.Same(_frm.txtDate, _frm.ActiveControl)
+        _frm.txtDate.SelectAll()
+        Assert.Equal("20261215", _frm.txtDate.SelectedText)
+        FormTestHelper.UserClick(_frm.txtNum)
         Assert.Equal("2026/12/15", _frm.txtDate.Text)
     End Sub
 
