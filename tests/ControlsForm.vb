@@ -21,6 +21,7 @@ Public Class ControlsForm
     Public Sub New()
         Me.SuspendLayout()
         Me.Name = "ControlsForm"
+        Me.KeyPreview = True
         txtNum.Name = "txtNum"
         txtNum.ControlSetting.ViewItemName = "数量"
         txtNum.IsMustInput = True

@@ -146,4 +146,67 @@ Public Class ControlsTest
         Assert.Equal("", _frm.txtNum.Text)
     End Sub
 
+    Public Class Item
+        Public Property Code As String
+        Public Property Name As String
+    End Class
+
+    Private Sub PressSearchKey(ByVal target As Control)
+        _frm.ControlSearchUseCtrlKey = False
+        target.Focus()
+        FormTestHelper.PostInput(target, {&H100, CInt(Keys.F), 1}, {&H102, AscW("f"c), 1}, {&H101, CInt(Keys.F), 1})
+    End Sub
+
+    <Fact>
+    Public Sub SearchIconOpensTheCalendarAndWritesThePickedDate()
+        Dim shown = FormTestHelper.WithDialogs(
+            Sub() FormTestHelper.PostInput(_frm.lblDate, {&H201, 1, (_frm.lblDate.Height \ 2) << 16 Or (_frm.lblDate.Width - 10)},
+                                                         {&H202, 0, (_frm.lblDate.Height \ 2) << 16 Or (_frm.lblDate.Width - 10)}),
+            Function(f)
+                Dim cal = FormTestHelper.AllControls(f).OfType(Of MonthCalendar)().First()
+                cal.SetDate(New Date(2026, 12, 24))
+                GetType(MonthCalendar).GetMethod("OnDateSelected", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                    .Invoke(cal, New Object() {New DateRangeEventArgs(New Date(2026, 12, 24), New Date(2026, 12, 24))})
+                Return True
+            End Function)
+        Assert.Single(shown)
+        Assert.Equal("2026/12/24", _frm.txtDate.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SearchKeyOpensThePickListAndWritesTheChosenValue()
+        _frm.txtLinked.ControlSearchMode = ControlSearchModeList.EasySearch
+        With _frm.txtLinked.EasySearchParams
+            .SearchDataSource = New List(Of Item) From {New Item With {.Code = "A1", .Name = "東京"}, New Item With {.Code = "B2", .Name = "大阪"}}
+            .SearchItems.Add(New EasySearchWindowParamItems With {.DataPropertyName = "Code", .Text = "コード"})
+            .SearchItems.Add(New EasySearchWindowParamItems With {.DataPropertyName = "Name", .Text = "名称"})
+            .ResultMember = "Code"
+        End With
+        Dim shown = FormTestHelper.WithDialogs(Sub() PressSearchKey(_frm.txtLinked),
+                                               Function(f)
+                                                   FormTestHelper.AllControls(f).OfType(Of TextBox)().First().Text = "大"
+                                                   Return FormTestHelper.ClickButton(f, "選択")
+                                               End Function)
+        Assert.Contains("東京", Assert.Single(shown))
+        Assert.Equal("B2", _frm.txtLinked.Text)
+    End Sub
+
+    <Fact>
+    Public Sub UserSearchRaisesTheEventAndFileSearchOpensTheDialog()
+        Dim raised = 0
+        AddHandler _frm.txtLinked.UserControlSearch, Sub(s, e) raised += 1
+        _frm.txtLinked.ControlSearchMode = ControlSearchModeList.UserSearch
+        _frm.txtLinked.ControlSearchExcute()
+        Assert.Equal(1, raised)
+        Dim csv = FormTestHelper.WriteCsv(_root, "picked.csv", "x")
+        _frm.txtLinked.ControlSearchMode = ControlSearchModeList.OpenFileSearchForCsv
+        FormTestHelper.WithDialogs(Sub() _frm.txtLinked.ControlSearchExcute(),
+                                   Function(f)
+                                       Dim label = FormTestHelper.AllControls(f).OfType(Of Label)().First(Function(l) l.Text.StartsWith("File name"))
+                                       FormTestHelper.AllControls(f).OfType(Of ComboBox)().First(Function(c) Math.Abs(c.Top - label.Top) < 10).Text = csv
+                                       Return FormTestHelper.ClickButton(f, "Open")
+                                   End Function)
+        Assert.Equal(csv, _frm.txtLinked.Text)
+    End Sub
+
 End Class

@@ -133,7 +133,7 @@ Public Class FormTestHelper
         Return list
     End Function
 
-    ''' <summary>All text shown in a window (labels, list items, tool strip items), to read a message box or the error list.</summary>
+    ''' <summary>All text shown in a window (labels, lists, grids, tool strips), to read a message box or the error list.</summary>
     Public Shared Function ShownText(ByVal f As Form) As String
         Dim sb As New StringBuilder(f.Text)
         ' Mono's message box draws its text itself and keeps it in a field.
@@ -143,6 +143,10 @@ Public Class FormTestHelper
             If TypeOf c Is ListBox Then
                 For Each item In CType(c, ListBox).Items
                     sb.AppendLine(item.ToString())
+                Next
+            ElseIf TypeOf c Is DataGridView Then
+                For Each row As DataGridViewRow In CType(c, DataGridView).Rows
+                    sb.AppendLine(String.Join(",", row.Cells.Cast(Of DataGridViewCell)().Select(Function(cell) Convert.ToString(cell.Value))))
                 Next
             ElseIf TypeOf c Is ToolStrip Then
                 For Each item As ToolStripItem In CType(c, ToolStrip).Items
