@@ -154,7 +154,7 @@ Public Class ControlsTest
     Private Sub PressSearchKey(ByVal target As Control)
         _frm.ControlSearchUseCtrlKey = False
         target.Focus()
-        FormTestHelper.PostInput(target, {&H100, CInt(Keys.F), 1}, {&H102, AscW("f"c), 1}, {&H101, CInt(Keys.F), 1})
+        FormTestHelper.UserKey(target, Keys.F)
     End Sub
 
     <Fact>
@@ -207,6 +207,125 @@ Public Class ControlsTest
                                        Return FormTestHelper.ClickButton(f, "Open")
                                    End Function)
         Assert.Equal(csv, _frm.txtLinked.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ComboMustSelectModesAndListMatch()
+        _frm.cmb.SelectedIndex = 0
+        Assert.False(_frm.cmb.ErrorCheck())
+        _frm.cmb.SelectedIndex = 1
+        Assert.True(_frm.cmb.ErrorCheck())
+        _frm.cmb.MustInputType = ComboBoxExBase.MustInputTypeList.MustInputText
+        _frm.cmb.UnMatchListError = True
+        FormTestHelper.UserType(_frm.cmb, "名古屋")
+        Assert.False(_frm.cmb.ErrorCheck())
+        _frm.cmb.SelectedIndex = 2
+        Assert.True(_frm.cmb.ErrorCheck())
+        _frm.cmb.Text = ""
+        Assert.False(_frm.cmb.ErrorCheck())
+    End Sub
+
+    <Fact>
+    Public Sub ComboColumnsLinksAndClear()
+        _frm.cmb.Items.Clear()
+        _frm.cmb.IsMultiColumn = True
+        _frm.cmb.DrawMode = DrawMode.OwnerDrawFixed
+        _frm.cmb.MultiColumnSetting1.DisplayMember = "Code"
+        _frm.cmb.MultiColumnSetting2.DisplayMember = "Name"
+        _frm.cmb.DisplayMember = "Name"
+        _frm.cmb.ValueMember = "Code"
+        _frm.cmb.ChangeItemLinkSetting.Add(New ComboChangeItemLinkSetting With {
+            .LinkAction = ComboChangeItemLinkSetting.LinkActionList.ValueMemberToText, .LinkControl = _frm.txtLinked})
+        _frm.cmb.DataSource = New List(Of Item) From {New Item With {.Code = "", .Name = ""}, New Item With {.Code = "A1", .Name = "東京"}, New Item With {.Code = "B2", .Name = "大阪"}}
+        _frm.cmb.SelectedIndex = 2
+        Assert.Equal("B2", _frm.cmb.SelectedMultiColumnText1())
+        Assert.Equal("大阪", _frm.cmb.SelectedMultiColumnText2())
+        Assert.Equal("B2", _frm.txtLinked.Text)
+        _frm.cmb.DroppedDown = True
+        Application.DoEvents()
+        _frm.cmb.DroppedDown = False
+        _frm.cmb.ClearType = ComboBoxExBase.ClearTypeList.UserSelect
+        _frm.cmb.ClearValue = "A1"
+        _frm.cmb.ControlClear()
+        Assert.Equal("東京", _frm.cmb.Text)
+        _frm.cmb.ClearType = ComboBoxExBase.ClearTypeList.TopItem
+        _frm.cmb.ControlClear()
+        Assert.Equal(0, _frm.cmb.SelectedIndex)
+    End Sub
+
+    <Fact>
+    Public Sub CheckedListKeysMustCheckSelectAllAndClear()
+        _frm.clb.ItemAdd("k1", "一")
+        _frm.clb.ItemAdd("k2", "二")
+        Assert.False(_frm.clb.ErrorCheck())
+        _frm.clb.SetItemCheckStateKey("k2", CheckState.Checked)
+        Assert.True(_frm.clb.ErrorCheck())
+        Assert.Equal(CheckState.Checked, _frm.clb.GetItemCheckStateKey("k2"))
+        Assert.Equal({"k2"}, _frm.clb.GetAllItemCheckState(CheckState.Checked).Cast(Of Object)().ToArray())
+        Dim ctrlA = Sub() GetType(CheckedListBox).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                              .Invoke(_frm.clb, New Object() {New KeyEventArgs(Keys.Control Or Keys.A)})
+        ctrlA()
+        Assert.True(_frm.clb.IsAllItemCheckState(CheckState.Checked))
+        ctrlA()
+        Assert.True(_frm.clb.IsAllItemCheckState(CheckState.Unchecked))
+        _frm.clb.ClearType = CheckedListBoxExBase.ClearTypeList.CheckedAll
+        _frm.clb.ControlClear()
+        Assert.True(_frm.clb.IsAllItemCheckState(CheckState.Checked))
+    End Sub
+
+    <Fact>
+    Public Sub ButtonKeysAndEnterMoveClick()
+        Dim clicks = 0
+        AddHandler _frm.btn.Click, Sub(s, e) clicks += 1
+        FormTestHelper.UserKey(_frm.txtLinked, Keys.F5)
+        Assert.Equal(1, clicks)
+        _frm.btn.OnClickCtrlKey = True
+        FormTestHelper.UserKey(_frm.txtLinked, Keys.F5)
+        Assert.Equal(1, clicks)
+        _frm.btn.IsEnterKeyMoveClick = True
+        _frm.clb.ItemAdd("k1", "一")
+        _frm.clb.SetItemCheckStateKey("k1", CheckState.Checked)
+        _frm.clb.Focus()
+        FormTestHelper.UserKey(_frm.clb, Keys.Enter)
+        Assert.Equal(2, clicks)
+    End Sub
+
+    <Fact>
+    Public Sub ModalWaitWindowShowsProgressAndTakesCancel()
+        _frm.btn.ShowWaitWindow = ButtonExBase.ShowWaitWindowList.DispForMainJobIsMain
+        _frm.WaitWinSetting.ShowCancelButton = True
+        _frm.WaitWinSetting.ShowProgressBar = True
+        Dim seen As String = Nothing
+        Dim cancelled As Boolean
+        AddHandler _frm.btn.Click, Sub(s, e)
+                                       Dim w = Application.OpenForms.OfType(Of WaitWindow)().Single()
+                                       _frm.btn.WaitWindowMessage = "処理中です"
+                                       _frm.btn.WaitWindowSetPgBarMaximum(2)
+                                       _frm.btn.WaitWindowSetPgBarMaximum()
+                                       seen = w.Message & " " & w.MyProgressBar.Value & "/" & w.MyProgressBar.Maximum
+                                       Assert.False(_frm.btn.WaitWindowCancel)
+                                       FormTestHelper.ClickButton(w, "キャンセル")
+                                       cancelled = _frm.btn.WaitWindowCancel
+                                   End Sub
+        _frm.btn.PerformClick()
+        Assert.Equal("処理中です 1/2", seen)
+        Assert.True(cancelled)
+        Assert.Empty(Application.OpenForms.OfType(Of WaitWindow)())
+    End Sub
+
+    <Fact>
+    Public Sub FolderIsRememberedPerAccessKeyAndLinkControl()
+        Using dlg As New FolderBrowserDialogEx With {.FolderPathAccessKey = "K", .FolderPathLinkControl = _frm.txtLinked}
+            _frm.txtLinked.Text = _root
+            dlg.SaveFolderSetting()
+            _frm.txtLinked.Text = ""
+            dlg.ReadFileSetting()
+            Assert.Equal(_root, _frm.txtLinked.Text)
+        End Using
+        Using other As New FolderBrowserDialogEx With {.FolderPathAccessKey = "L", .FolderPathLinkControl = _frm.txtLinked}
+            other.ReadFileSetting()
+            Assert.Equal("", _frm.txtLinked.Text)
+        End Using
     End Sub
 
 End Class

@@ -104,13 +104,9 @@ Public Class FormTestHelper
         PostInput(target, text.Select(Function(c) New Integer() {&H102, AscW(c), 1}).ToArray())
     End Sub
 
-    ''' <summary>Presses and releases a key (Enter, F5, ...) on the control.</summary>
+    ''' <summary>Presses and releases a key (Enter, F5, ...) on the control; the message loop makes its character.</summary>
     Public Shared Sub UserKey(ByVal target As Control, ByVal key As Keys)
-        Dim messages As New List(Of Integer())
-        messages.Add({&H100, CInt(key), 1})
-        If key = Keys.Enter Then messages.Add({&H102, 13, 1})
-        messages.Add({&H101, CInt(key), 1})
-        PostInput(target, messages.ToArray())
+        PostInput(target, {&H100, CInt(key), 1}, {&H101, CInt(key), 1})
     End Sub
 
     ''' <summary>Clicks the button of a message box or dialog whose text starts with one of the texts.</summary>

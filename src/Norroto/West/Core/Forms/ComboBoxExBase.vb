@@ -1184,7 +1184,8 @@ Namespace Norroto.West.Core.Forms
             If Me.DropDownStyle = ComboBoxStyle.DropDownList Then
                 Return False
             End If
-            If _isMaxLengthSJis = False Then Return False
+            ' A ComboBox's MaxLength of 0 means no limit, as in the key-press check.
+            If _isMaxLengthSJis = False OrElse MaxLength <= 0 Then Return False
 
             If SharedString.GetByteCount(MyBase.Text) > MaxLength Then
                 Dim n As Integer = MyBase.SelectionStart
