@@ -65,6 +65,22 @@ Public Class ControlsTest
     End Sub
 
     <Fact>
+    Public Sub CommasAndZeroPaddingAreAddedOnLeave()
+        _frm.txtLinked.IsAutoFormat = TextBoxExBase.AutoFormatList.Numeric
+        _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.Numeric
+        _frm.txtLinked.MaxNumericSeisu = 9
+        FormTestHelper.UserType(_frm.txtLinked, "1234567")
+        FormTestHelper.UserClick(_frm.txtNum)
+        _frm.txtLinked.SelectAll()
+        Assert.Equal("1,234,567", _frm.txtLinked.SelectedText)
+        Assert.Equal("1234567", _frm.txtLinked.Text)
+        _frm.txtSjis.IsAutoFormat = TextBoxExBase.AutoFormatList.PadZero
+        FormTestHelper.UserType(_frm.txtSjis, "12")
+        FormTestHelper.UserClick(_frm.txtNum)
+        Assert.Equal("0012", _frm.txtSjis.Text)
+    End Sub
+
+    <Fact>
     Public Sub ShortCutDateTakesTodaysYearAndMonth()
         FormTestHelper.UserType(_frm.txtDate, "05")
         FormTestHelper.UserKey(_frm.txtDate, Keys.Enter)
