@@ -294,7 +294,7 @@ Public Class BnEntity804
 
                 Case "0"
                     Dim okuriLaserItem = Me._okurijoTypeLaser.Where(Function(x) x.Key1Char = okurijoSyubetu)
-                    If okuriLaserItem.Count < idx - 1 Then
+                    If okuriLaserItem.Count < idx Then
                         Throw New BaseException("レーザープリンタの印刷設定キーが設定されていません。管理マスタを確認してください。", True)
                     End If
                     If okuriLaserItem.ElementAtOrDefault(idx - 1).UseFlag = False Then
@@ -304,7 +304,7 @@ Public Class BnEntity804
 
                 Case "1"
                     Dim okuriThermalItem = Me._okurijoTypeThermal.Where(Function(x) x.Key1Char = okurijoSyubetu)
-                    If okuriThermalItem.Count < idx - 1 Then
+                    If okuriThermalItem.Count < idx Then
                         Throw New BaseException("サーマルプリンタの印刷設定キーが設定されていません。管理マスタを確認してください。", True)
                     End If
                     If okuriThermalItem.ElementAtOrDefault(idx - 1).UseFlag = False Then
