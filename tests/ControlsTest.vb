@@ -129,7 +129,7 @@ Public Class ControlsTest
 
     <Fact>
     Public Sub RangeAndMinimumLength()
-        _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.Number
+        _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.Numeric
         _frm.txtLinked.RangeMinValue = "10"
         _frm.txtLinked.RangeMaxValue = "20"
         _frm.txtLinked.RangeCheckType = TextBoxExBase.RangeCheckTypeList.OverToDown

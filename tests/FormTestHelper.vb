@@ -85,6 +85,11 @@ Public Class FormTestHelper
                         .First(Function(m) m.Name = "PostMessage")
         Dim msgType = post.GetParameters()(1).ParameterType
         For Each m In messages
+            If target.IsDisposed Then Exit For
+            ' A key goes through PreProcessMessage first (command and dialog keys), as the
+            ' message loop of Application.Run does; DoEvents alone skips that step.
+            Dim msg = Message.Create(target.Handle, m(0), New IntPtr(m(1)), New IntPtr(m(2)))
+            If m(0) = &H100 AndAlso target.PreProcessMessage(msg) Then Continue For
             post.Invoke(Nothing, New Object() {target.Handle, [Enum].ToObject(msgType, m(0)), New IntPtr(m(1)), New IntPtr(m(2))})
         Next
         For i = 1 To 10

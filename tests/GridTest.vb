@@ -1,0 +1,125 @@
+Imports System.IO
+Imports CalviRex.MyApplication
+Imports Norroto.West.Core.EnumType
+Imports Norroto.West.Core.Forms
+
+<Collection("Forms")>
+Public Class GridTest
+    Implements IDisposable
+
+    Private ReadOnly _root As String = FormTestHelper.NewDataRoot()
+    Private ReadOnly _frm As New GridForm
+    Private ReadOnly _errors As New List(Of Exception)
+    Private ReadOnly _onError As Threading.ThreadExceptionEventHandler = Sub(s, e) _errors.Add(e.Exception)
+
+    Public Sub New()
+        AddHandler Application.ThreadException, _onError
+        _frm.SharedInfo = New SharedInformation
+        Directory.CreateDirectory(_frm.SharedInfo.GetUserSettingPath())
+        _frm.Rows.Add(New GridForm.GridRow With {.Code = "1", .Name = "一", .Qty = "5"})
+        _frm.Rows.Add(New GridForm.GridRow With {.Code = "2", .Name = "二", .Qty = "6"})
+        _frm.Rows.Add(New GridForm.GridRow With {.Code = "3", .Name = "三", .Qty = "7"})
+        _frm.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _frm.Dispose()
+        RemoveHandler Application.ThreadException, _onError
+        Assert.Empty(_errors)
+    End Sub
+
+    Private Function Codes() As String
+        Return String.Join(",", _frm.Rows.Select(Function(r) r.Code))
+    End Function
+
+    <Fact>
+    Public Sub CheckAllMarksCellsAndTheFormListsThem()
+        _frm.Rows(2).Code = ""
+        _frm.Rows(0).Qty = "20"
+        _frm.bs.ResetBindings(False)
+        Assert.False(_frm.dgv.ErrorCheckAll())
+        Assert.Equal({"0/2", "2/0"}, _frm.dgv.CellErrorInfoList.Keys.Select(Function(c) c.ColumnIndex & "/" & c.RowIndex).OrderBy(Function(k) k).ToArray())
+        Assert.NotEqual("", _frm.dgv(0, 2).ErrorText)
+        _frm.MyErrorClear()
+        Assert.False(_frm.MyErrorCheck(_frm))
+        Dim shown = FormTestHelper.WithDialogs(Sub() _frm.MyErrorShow(), Function(f) FormTestHelper.ClickButton(f, "閉じる"))
+        Assert.Contains("[ 明細 - コード ] (3行目)", Assert.Single(shown))
+        Assert.Contains("[ 明細 - 数量 ] (1行目)", shown(0))
+        _frm.dgv.ErrorClearAll()
+        Assert.Equal("", _frm.dgv(0, 2).ErrorText)
+        _frm.Rows(2).Code = "3"
+        _frm.Rows(0).Qty = "5"
+        _frm.bs.ResetBindings(False)
+        Assert.True(_frm.dgv.ErrorCheckAll())
+    End Sub
+
+    <Fact>
+    Public Sub ACodeTypedTwiceIsRefusedAsItIsEntered()
+        _frm.dgv.Focus()
+        _frm.dgv.CurrentCell = _frm.dgv(0, 2)
+        _frm.dgv.BeginEdit(True)
+        FormTestHelper.UserType(_frm.dgv.EditingControl, "1")
+        FormTestHelper.UserKey(_frm.dgv.EditingControl, Keys.Enter)
+        Assert.NotEqual("", _frm.dgv(0, 2).ErrorText)
+    End Sub
+
+    <Fact>
+    Public Sub EnterMovesRightSkippingColumnsWithoutTabStop()
+        _frm.colName.CellTabStop = False
+        _frm.dgv.Focus()
+        _frm.dgv.CurrentCell = _frm.dgv(0, 0)
+        FormTestHelper.UserKey(_frm.dgv, Keys.Enter)
+        Assert.True(_frm.dgv.IsCurrentCellInEditMode)
+        FormTestHelper.UserKey(_frm.dgv.EditingControl, Keys.Enter)
+        Assert.Equal(2, _frm.dgv.CurrentCell.ColumnIndex)
+    End Sub
+
+    <Fact>
+    Public Sub TypingIsFilteredByTheColumnCheck()
+        _frm.dgv.Focus()
+        _frm.dgv.CurrentCell = _frm.dgv(0, 0)
+        _frm.dgv.BeginEdit(True)
+        Application.DoEvents()
+        FormTestHelper.UserType(_frm.dgv.EditingControl, "a9")
+        _frm.dgv.EndEdit()
+        Assert.Equal("9", _frm.Rows(0).Code)
+        Assert.True(_frm.dgv.UserModified)
+        _frm.dgv.UserModifiedReset()
+        Assert.False(_frm.dgv.UserModified)
+    End Sub
+
+    <Fact>
+    Public Sub RowsMoveUpDownAndToTheEnds()
+        _frm.dgv.CurrentCell = _frm.dgv(0, 0)
+        _frm.dgv.RowMove(True)
+        Assert.Equal("2,1,3", Codes())
+        _frm.dgv.RowMoveMost(True)
+        Assert.Equal("2,3,1", Codes())
+        _frm.dgv.RowMove(False)
+        Assert.Equal("2,1,3", Codes())
+    End Sub
+
+    Public Class Pick
+        Public Property Value As String
+    End Class
+
+    <Fact>
+    Public Sub ColumnPickListWritesIntoTheBoundItem()
+        _frm.colName.ControlSearchMode = ControlSearchModeList.EasySearch
+        With _frm.colName.EasySearchParams
+            .SearchDataSource = New List(Of Pick) From {New Pick With {.Value = "甲"}, New Pick With {.Value = "乙"}}
+            .SearchItems.Add(New EasySearchWindowParamItems With {.DataPropertyName = "Value", .Text = "値"})
+            .ResultMember = "Value"
+        End With
+        _frm.dgv.Focus()
+        _frm.dgv.CurrentCell = _frm.dgv(1, 1)
+        FormTestHelper.WithDialogs(Sub() _frm.colName.ControlSearchExcute(),
+                                   Function(f)
+                                       FormTestHelper.AllControls(f).OfType(Of TextBox)().First().Text = "乙"
+                                       Return FormTestHelper.ClickButton(f, "選択")
+                                   End Function)
+        Assert.Equal("乙", _frm.Rows(1).Name)
+    End Sub
+
+End Class
