@@ -20,9 +20,9 @@ Module MainModule
     Public Sub Main()
 
         '二重起動チェック
-        If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
-            ' Another process with the same name is already running. Matching is by process name
-            ' only, so any executable with this name counts.
+        If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 OrElse CountOtherMonoCopies() > 0 Then
+            ' Another process with the same name, or under Mono with this program file, is already
+            ' running, so any executable with this name counts.
             MessageBoxExBase.ShowWarning("既にシステムが起動しています。")
             ' End stops the process at once, before any folders are created or a window opens.
             Application.Exit()
@@ -55,6 +55,26 @@ Module MainModule
         End Using
 
     End Sub
+
+    ''' <summary>
+    ''' Under Mono every other Mono program is named "mono-sgen", so the name check above finds only
+    ''' this process there. Other copies are found by this program's file on their command line.
+    ''' </summary>
+    Private Function CountOtherMonoCopies() As Integer
+        Dim exe As String = Path.GetFileName(Reflection.Assembly.GetEntryAssembly().Location)
+        Dim count As Integer = 0
+        For Each p As Process In Process.GetProcesses()
+            Try
+                If p.Id <> Process.GetCurrentProcess.Id AndAlso File.Exists("/proc/" & p.Id & "/cmdline") AndAlso _
+                    File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(ChrW(0)).Any(Function(a) Path.GetFileName(a) = exe) Then
+                    count += 1
+                End If
+            Catch ex As IOException
+                ' The process ended meanwhile.
+            End Try
+        Next
+        Return count
+    End Function
 
     ''' <summary>
     ''' 必要なディレクトリを生成します。
