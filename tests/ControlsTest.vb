@@ -1,30 +1,14 @@
 Imports System.IO
-Imports CalviRex.MyApplication
 Imports Norroto.West.Core.EnumType
 Imports Norroto.West.Core.Forms
 Imports CalviRex.Forms
 
 <Collection("Forms")>
 Public Class ControlsTest
-    Implements IDisposable
-
-    Private ReadOnly _root As String = FormTestHelper.NewDataRoot()
-    Private ReadOnly _frm As New ControlsForm
-    Private ReadOnly _errors As New List(Of Exception)
-    Private ReadOnly _onError As Threading.ThreadExceptionEventHandler = Sub(s, e) _errors.Add(e.Exception)
+    Inherits FormTestBase(Of ControlsForm)
 
     Public Sub New()
-        AddHandler Application.ThreadException, _onError
-        _frm.SharedInfo = New SharedInformation
-        Directory.CreateDirectory(_frm.SharedInfo.GetUserSettingPath())
-        _frm.Show()
-        Application.DoEvents()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _frm.Dispose()
-        RemoveHandler Application.ThreadException, _onError
-        Assert.Empty(_errors)
+        ShowForm()
     End Sub
 
     Private Function Errors() As String

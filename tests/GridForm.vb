@@ -12,6 +12,7 @@ Public Class GridForm
         Public Property Code As String
         Public Property Name As String
         Public Property Qty As String
+        Public Property Target As Boolean
     End Class
 
     Public ReadOnly Rows As New BindingList(Of GridRow)
@@ -20,6 +21,8 @@ Public Class GridForm
     Public ReadOnly colCode As New DataGridViewTextBoxColumnExBase
     Public ReadOnly colName As New DataGridViewTextBoxColumnExBase
     Public ReadOnly colQty As New DataGridViewTextBoxColumnExBase
+    Public ReadOnly colChk As New DataGridViewCheckBoxColumnExBase
+    Public ReadOnly tsg As New ToolStripDataGridViewEx
     Public ReadOnly txtAfter As New TextBoxEx
 
     Public Sub New()
@@ -42,18 +45,25 @@ Public Class GridForm
         colQty.MaxNumericSeisu = 3
         colQty.RangeMinValue = "1"
         colQty.RangeMaxValue = "10"
+        colChk.Name = "colChk"
+        colChk.HeaderText = "対象"
+        colChk.DataPropertyName = "Target"
         dgv.Name = "dgv"
         dgv.ViewItemName = "明細"
         dgv.AutoGenerateColumns = False
-        dgv.Columns.AddRange(New DataGridViewColumn() {colCode, colName, colQty})
+        dgv.Columns.AddRange(New DataGridViewColumn() {colCode, colName, colQty, colChk})
         dgv.CellMove = Norroto.West.Core.Forms.DataGridViewExBase.CellMoveModeType.EnterRight
-        dgv.SetBounds(10, 10, 380, 200)
+        dgv.SetBounds(10, 40, 380, 170)
+        tsg.Name = "tsg"
+        tsg.SetBounds(10, 10, 380, 25)
+        tsg.LinkDataGridView = dgv
         dgv.TabIndex = 0
         txtAfter.Name = "txtAfter"
         txtAfter.SetBounds(10, 220, 100, 20)
         txtAfter.TabIndex = 1
         bs.DataSource = Rows
         dgv.DataSource = bs
+        Me.Controls.Add(tsg)
         Me.Controls.Add(dgv)
         Me.Controls.Add(txtAfter)
         Me.ClientSize = New Size(400, 260)

@@ -1,32 +1,16 @@
 Imports System.IO
-Imports CalviRex.MyApplication
 Imports Norroto.West.Core.EnumType
 Imports Norroto.West.Core.Forms
 
 <Collection("Forms")>
 Public Class GridTest
-    Implements IDisposable
-
-    Private ReadOnly _root As String = FormTestHelper.NewDataRoot()
-    Private ReadOnly _frm As New GridForm
-    Private ReadOnly _errors As New List(Of Exception)
-    Private ReadOnly _onError As Threading.ThreadExceptionEventHandler = Sub(s, e) _errors.Add(e.Exception)
+    Inherits FormTestBase(Of GridForm)
 
     Public Sub New()
-        AddHandler Application.ThreadException, _onError
-        _frm.SharedInfo = New SharedInformation
-        Directory.CreateDirectory(_frm.SharedInfo.GetUserSettingPath())
         _frm.Rows.Add(New GridForm.GridRow With {.Code = "1", .Name = "一", .Qty = "5"})
         _frm.Rows.Add(New GridForm.GridRow With {.Code = "2", .Name = "二", .Qty = "6"})
         _frm.Rows.Add(New GridForm.GridRow With {.Code = "3", .Name = "三", .Qty = "7"})
-        _frm.Show()
-        Application.DoEvents()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _frm.Dispose()
-        RemoveHandler Application.ThreadException, _onError
-        Assert.Empty(_errors)
+        ShowForm()
     End Sub
 
     Private Function Codes() As String
@@ -120,6 +104,51 @@ Public Class GridTest
                                        Return FormTestHelper.ClickButton(f, "選択")
                                    End Function)
         Assert.Equal("乙", _frm.Rows(1).Name)
+    End Sub
+
+    <Fact>
+    Public Sub GridWideChecksAndEmptyRows()
+        _frm.dgv.DeleteEmptyRows = DataGridViewExBase.DeleteEmptyRowsType.ForErrorCheckAll
+        _frm.Rows.Add(New GridForm.GridRow With {.Code = "", .Name = "", .Qty = ""})
+        _frm.dgv.IsDupeInput = "colName"
+        _frm.Rows(2).Name = "一"
+        _frm.bs.ResetBindings(False)
+        Assert.False(_frm.dgv.ErrorCheckAll())
+        Assert.Equal(3, _frm.Rows.Count)
+        Assert.Contains("1行目", Assert.Single(_frm.dgv.GridErrorInfo.ErrorMessageList))
+        _frm.Rows(2).Name = "三"
+        _frm.colChk.IsMustCheck = True
+        _frm.bs.ResetBindings(False)
+        Assert.False(_frm.dgv.ErrorCheckAll())
+        _frm.Rows(1).Target = True
+        _frm.bs.ResetBindings(False)
+        Assert.True(_frm.dgv.ErrorCheckAll())
+    End Sub
+
+    <Fact>
+    Public Sub CellFormatsAreRemovedForEditingAndAddedAfter()
+        _frm.colName.IsAutoFormat = Norroto.West.Core.Forms.DataGridViewColumn.DataGridViewTextBoxColumnExBase.AutoFormatList.DateYYYYMMDD
+        _frm.Rows(0).Name = "20261215"
+        _frm.bs.ResetBindings(False)
+        _frm.dgv.Focus()
+        _frm.dgv.CurrentCell = _frm.dgv(1, 0)
+        _frm.dgv.BeginEdit(True)
+        Application.DoEvents()
+        Assert.Equal("20261215", _frm.dgv.EditingControl.Text)
+        _frm.dgv.EndEdit()
+        _frm.dgv.CurrentCell = _frm.dgv(2, 0)
+        Assert.Equal("2026/12/15", _frm.Rows(0).Name)
+    End Sub
+
+    <Fact>
+    Public Sub ToolStripMovesRowsWhenEnabled()
+        _frm.tsg.EnabledUpDownButtons = True
+        _frm.dgv.CurrentCell = _frm.dgv(0, 0)
+        Dim strip = FormTestHelper.AllControls(_frm.tsg).OfType(Of ToolStrip)().First()
+        strip.Items("tsbDown").PerformClick()
+        Assert.Equal("2,1,3", Codes())
+        strip.Items("tsbMostDown").PerformClick()
+        Assert.Equal("2,3,1", Codes())
     End Sub
 
 End Class

@@ -1506,13 +1506,7 @@ Namespace Norroto.West.Core.Forms
                         Return False
                     End If
                 End If
-                If Me.DataSource IsNot Nothing Then
-                    ' Mono's DataGridView does not remove a bound row from its data source, so the
-                    ' row is removed through the currency manager, as the grid on .NET does.
-                    CType(Me.BindingContext(Me.DataSource, Me.DataMember), CurrencyManager).RemoveAt(index)
-                Else
-                    Me.Rows.RemoveAt(index)
-                End If
+                Me.RemoveRowAt(index)
                 If isEvent Then
                     Dim removedE As New DataGridViewRowEventArgs(removeRow)
                     ' Likewise only the base class raises UserDeletedRow here.
@@ -2919,6 +2913,18 @@ Namespace Norroto.West.Core.Forms
         End Sub
 
         ''' <summary>
+        ''' Mono's DataGridView does not remove a bound row from its data source, so a bound row is
+        ''' removed through the currency manager, as the grid on .NET does by itself.
+        ''' </summary>
+        Private Sub RemoveRowAt(ByVal index As Integer)
+            If Me.DataSource IsNot Nothing Then
+                CType(Me.BindingContext(Me.DataSource, Me.DataMember), CurrencyManager).RemoveAt(index)
+            Else
+                Me.Rows.RemoveAt(index)
+            End If
+        End Sub
+
+        ''' <summary>
         ''' DeleteEmptyRowsプロパティの設定値に一致する自動削除モードの実行を行います
         ''' </summary>
         ''' <remarks></remarks>
@@ -2979,7 +2985,7 @@ Namespace Norroto.West.Core.Forms
             For rowIndex As Integer = colHash.Count - 1 To 0 Step -1
                 ' Removing from the end keeps the indices of the rows still to be removed valid.
                 If colHash(rowIndex) Then
-                    Me.Rows.RemoveAt(rowIndex)
+                    Me.RemoveRowAt(rowIndex)
                 End If
             Next
         End Sub
