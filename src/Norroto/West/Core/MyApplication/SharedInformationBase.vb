@@ -25,7 +25,6 @@ Namespace Norroto.West.Core.MyApplication
                 End If
                 _myExHandler = value
                 If value IsNot Nothing Then
-                    Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
                     AddHandler Application.ThreadException, AddressOf value.OnThreadException
                     AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf value.OnUnhandledException
                 End If
