@@ -13,6 +13,7 @@ Public Class GridForm
         Public Property Name As String
         Public Property Qty As String
         Public Property Target As Boolean
+        Public Property Kbn As String
     End Class
 
     Public ReadOnly Rows As New BindingList(Of GridRow)

@@ -151,4 +151,30 @@ Public Class GridTest
         Assert.Equal("2,3,1", Codes())
     End Sub
 
+    <Fact>
+    Public Sub TextAndComboColumnsFollowEachOther()
+        Dim colKbn As New DataGridViewColumn.DataGridViewComboBoxColumnExBase With {
+            .Name = "colKbn", .DataPropertyName = "Kbn", .ValueMember = "Value", .DisplayMember = "Value", .LinkTextColumnName = "colName",
+            .DataSource = New List(Of Pick) From {New Pick With {.Value = "A"}, New Pick With {.Value = "B"}}}
+        _frm.dgv.Columns.Add(colKbn)
+        _frm.colName.LinkComboColumnName = "colKbn"
+        _frm.dgv(1, 0).Value = "B"
+        Assert.True(_frm.dgv.ExcuteCellLinkTextToCombo(1, 0))
+        Assert.Equal("B", _frm.dgv(4, 0).Value)
+        _frm.dgv(1, 0).Value = "Z"
+        Assert.False(_frm.dgv.ExcuteCellLinkTextToCombo(1, 0))
+        Assert.Null(_frm.dgv(4, 0).Value)
+        _frm.dgv(4, 1).Value = "A"
+        Assert.True(_frm.dgv.ExcuteCellLinkTextToCombo(4, 1))
+        Assert.Equal("A", _frm.dgv(1, 1).Value)
+    End Sub
+
+    <Fact>
+    Public Sub NumbersShowWithSeparatorsOutsideEditing()
+        _frm.colQty.IsAutoFormat = Norroto.West.Core.Forms.DataGridViewColumn.DataGridViewTextBoxColumnExBase.AutoFormatList.Numeric
+        _frm.Rows(0).Qty = "1234567"
+        _frm.bs.ResetBindings(False)
+        Assert.Equal("1,234,567", _frm.dgv(2, 0).FormattedValue)
+    End Sub
+
 End Class
