@@ -177,4 +177,15 @@ Public Class GridTest
         Assert.Equal("1,234,567", _frm.dgv(2, 0).FormattedValue)
     End Sub
 
+    <Fact>
+    Public Sub RowsPastTheLimitAreNotEditedAndEnterLeavesTheGrid()
+        _frm.dgv.MaxEditRows = 3
+        _frm.dgv.IsNewRowNextControl = True
+        _frm.dgv.Focus()
+        _frm.dgv.CurrentCell = _frm.dgv(0, 3)
+        Assert.False(_frm.dgv.BeginEdit(True))
+        FormTestHelper.UserKey(_frm.dgv, Keys.Enter)
+        Assert.Same(_frm.txtAfter, _frm.ActiveControl)
+    End Sub
+
 End Class
