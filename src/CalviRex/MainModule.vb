@@ -62,10 +62,11 @@ Module MainModule
     ''' </summary>
     Private Function CountOtherMonoCopies() As Integer
         Dim exe As String = Path.GetFileName(Reflection.Assembly.GetEntryAssembly().Location)
+        Dim selfId As Integer = Process.GetCurrentProcess.Id
         Dim count As Integer = 0
         For Each p As Process In Process.GetProcesses()
             Try
-                If p.Id <> Process.GetCurrentProcess.Id AndAlso File.Exists("/proc/" & p.Id & "/cmdline") AndAlso _
+                If p.Id <> selfId AndAlso File.Exists("/proc/" & p.Id & "/cmdline") AndAlso _
                     File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(ChrW(0)).Any(Function(a) Path.GetFileName(a) = exe) Then
                     count += 1
                 End If
