@@ -1,7 +1,8 @@
 Imports System.IO
 
 ''' <summary>
-''' The program started as a user starts it: mono App.exe, twice.
+''' The program started as the README starts it, twice: under a launcher (as xvfb-run) whose command
+''' line names App.exe.
 ''' </summary>
 Public Class StartTest
 
@@ -31,11 +32,12 @@ Public Class StartTest
         Dim root = Path.Combine(Path.GetTempPath(), "bond999start_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(root)
         Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App.exe")
-        Using first = Run("mono", """" & exe & """", root)
+        Dim launch = "-c ""mono \""$0\""; exit"" """ & exe & """"
+        Using first = Run("sh", launch, root)
             Try
                 Assert.NotNull(WaitForWindow("取込CSVエディタ"))
                 Assert.True(Directory.Exists(Path.Combine(root, "GaldenexSystem", "SlipPrintSystem", "MasterPack")))
-                Using second = Run("mono", """" & exe & """", root)
+                Using second = Run("sh", launch, root)
                     Dim warning = WaitForWindow("警告")
                     Assert.NotNull(warning)
                     Run("xdotool", "key --window " & warning & " Return", "").WaitForExit()
@@ -43,7 +45,7 @@ Public Class StartTest
                 End Using
                 Assert.False(first.HasExited)
             Finally
-                If Not first.HasExited Then first.Kill()
+                Run("pkill", "-P " & first.Id, "").WaitForExit()
             End Try
         End Using
     End Sub

@@ -21,8 +21,8 @@ Module MainModule
 
         '二重起動チェック
         If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 OrElse CountOtherMonoCopies() > 0 Then
-            ' Another process with the same name, or under Mono with this program file, is already
-            ' running, so any executable with this name counts.
+            ' Another process with the same name, or under Mono a Mono runtime running this program
+            ' file, is already running, so any executable with this name counts.
             MessageBoxExBase.ShowWarning("既にシステムが起動しています。")
             ' End stops the process at once, before any folders are created or a window opens.
             Application.Exit()
@@ -58,7 +58,8 @@ Module MainModule
 
     ''' <summary>
     ''' Under Mono every other Mono program is named "mono-sgen", so the name check above finds only
-    ''' this process there. Other copies are found by this program's file on their command line.
+    ''' this process there. Other copies are Mono processes with this program's file on their command
+    ''' line; a launcher or shell that names the file is not one.
     ''' </summary>
     Private Function CountOtherMonoCopies() As Integer
         Dim exe As String = Path.GetFileName(Reflection.Assembly.GetEntryAssembly().Location)
@@ -66,11 +67,11 @@ Module MainModule
         Dim count As Integer = 0
         For Each p As Process In Process.GetProcesses()
             Try
-                If p.Id <> selfId AndAlso File.Exists("/proc/" & p.Id & "/cmdline") AndAlso _
+                If p.Id <> selfId AndAlso p.ProcessName.StartsWith("mono") AndAlso File.Exists("/proc/" & p.Id & "/cmdline") AndAlso _
                     File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(ChrW(0)).Any(Function(a) Path.GetFileName(a) = exe) Then
                     count += 1
                 End If
-            Catch ex As IOException
+            Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is InvalidOperationException
                 ' The process ended meanwhile.
             End Try
         Next
