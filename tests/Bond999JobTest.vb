@@ -148,6 +148,22 @@ Public Class Bond999JobTest
         Assert.All(_frm.dgvCsv.Columns.Cast(Of DataGridViewColumn)(), Sub(c) Assert.Equal(DataGridViewColumnSortMode.Automatic, c.SortMode))
         _frm.chkColumnSort.Checked = False
         Assert.All(_frm.dgvCsv.Columns.Cast(Of DataGridViewColumn)(), Sub(c) Assert.Equal(DataGridViewColumnSortMode.NotSortable, c.SortMode))
+        ' The columns made again by F11 follow the box too.
+        _frm.btnFnc11.PerformClick()
+        Assert.All(_frm.dgvCsv.Columns.Cast(Of DataGridViewColumn)(), Sub(c) Assert.Equal(DataGridViewColumnSortMode.NotSortable, c.SortMode))
+    End Sub
+
+    <Fact>
+    Public Sub ASortedGridDeletesTheRowUnderTheCursorAndIsExtractedAgain()
+        Extract("c,3" & vbCrLf & "a,1" & vbCrLf & "b,2" & vbCrLf)
+        _frm.chkColumnSort.Checked = True
+        _frm.dgvCsv.Sort(_frm.dgvCsv.Columns(0), ComponentModel.ListSortDirection.Ascending)
+        _frm.dgvCsv.CurrentCell = _frm.dgvCsv(0, 0)
+        _frm.btnFnc06.PerformClick()
+        Assert.Equal("b,2/c,3", GridText())
+        _frm.btnFnc09.PerformClick()
+        _frm.btnFnc21.PerformClick()
+        Assert.Equal("c,3/a,1/b,2", GridText())
     End Sub
 
     <Fact>

@@ -178,6 +178,8 @@ Public Class Bond999
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub btnFnc21_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFnc21.Click
+        ' A column sort of the grid stays on the table's view; it names a column removed here.
+        csvRecords.DefaultView.Sort = String.Empty
         csvRecords.Columns.Clear()
         csvRecords.Clear()
 
@@ -261,7 +263,8 @@ Public Class Bond999
         Dim col As Integer = dgvCsv.CurrentCell.ColumnIndex
         Dim lnum As Integer = dgvCsv.CurrentCell.RowIndex
 
-        csvRecords.Rows.RemoveAt(lnum)
+        ' The row that the grid row shows; on a sorted grid its index differs from the table's.
+        csvRecords.Rows.Remove(CType(dgvCsv.CurrentRow.DataBoundItem, DataRowView).Row)
 
         ' The focus moves up one row. Deleting the top row keeps index 0, which now holds the
         ' former second row.
@@ -306,6 +309,9 @@ Public Class Bond999
         ' so the table is bound again, as the grid on .NET does by itself.
         dgvCsv.DataSource = Nothing
         dgvCsv.DataSource = csvRecords
+        For Each dc As System.Windows.Forms.DataGridViewColumn In dgvCsv.Columns
+            dc.SortMode = If(chkColumnSort.Checked, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
+        Next
     End Sub
 End Class
 End Namespace
