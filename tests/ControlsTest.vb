@@ -49,19 +49,44 @@ Public Class ControlsTest
     End Sub
 
     <Fact>
-    Public Sub CommasAndZeroPaddingAreAddedOnLeave()
+    Public Sub FormatsAreShownOnLeaveAndRemovedOnEnter()
         _frm.txtLinked.IsAutoFormat = TextBoxExBase.AutoFormatList.Numeric
         _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.Numeric
         _frm.txtLinked.MaxNumericSeisu = 9
         FormTestHelper.UserType(_frm.txtLinked, "1234567")
         FormTestHelper.UserClick(_frm.txtNum)
-        _frm.txtLinked.SelectAll()
-        Assert.Equal("1,234,567", _frm.txtLinked.SelectedText)
+        Assert.Equal("1,234,567", _frm.txtLinked.Lines(0))
         Assert.Equal("1234567", _frm.txtLinked.Text)
+        FormTestHelper.UserClick(_frm.txtLinked)
+        Assert.Equal("1234567", _frm.txtLinked.Lines(0))
         _frm.txtSjis.IsAutoFormat = TextBoxExBase.AutoFormatList.PadZero
         FormTestHelper.UserType(_frm.txtSjis, "12")
         FormTestHelper.UserClick(_frm.txtNum)
-        Assert.Equal("0012", _frm.txtSjis.Text)
+        Assert.Equal("0012", _frm.txtSjis.Lines(0))
+        FormTestHelper.UserType(_frm.txtZip, "1234567")
+        FormTestHelper.UserType(_frm.txtDate, "05")
+        FormTestHelper.UserClick(_frm.txtNum)
+        Assert.Equal("123-4567", _frm.txtZip.Lines(0))
+        Assert.Equal(Date.Today.ToString("yyyy/MM/") & "05", _frm.txtDate.Lines(0))
+    End Sub
+
+    <Fact>
+    Public Sub TheErrorBalloonCoversOnlyItselfAndStaysAwayWhenHidden()
+        _frm.txtNum.Focus()
+        Application.DoEvents()
+        Assert.False(_frm.txtNum.ErrorCheck())
+        Assert.Equal("必須入力です。" & vbCrLf & "値を入力してください。", _frm.MyErrProvider.GetError(_frm.txtNum))
+        Application.DoEvents()
+        Dim popup = CType(GetType(SameToolTip).GetProperty("_popupForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                               .GetValue(_frm.ErrorToolTip), Form)
+        Dim txt = _frm.txtNum.RectangleToScreen(_frm.txtNum.ClientRectangle)
+        Assert.InRange(popup.Top, txt.Bottom - 5, txt.Bottom + 5)
+        Assert.InRange(popup.Width, 50, 300)
+        Assert.InRange(popup.Height, 30, 100)
+        FormTestHelper.UserClick(_frm.txtDate)
+        popup.Refresh()
+        Application.DoEvents()
+        Assert.True(popup.Bottom < 0 AndAlso popup.Right < 0, popup.Bounds.ToString())
     End Sub
 
     <Fact>

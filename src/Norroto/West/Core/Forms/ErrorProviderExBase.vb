@@ -22,8 +22,10 @@ Namespace Norroto.West.Core.Forms
         End Sub
 
         Public Shadows Sub SetError(ByVal control As Control, ByVal value As String)
+            ' The messages mark their line breaks with "\n".
+            value = If(value, "").Replace("\n", vbCrLf)
             MyBase.SetError(control, value)
-            RaiseEvent SetErrored(Me, New SetErroredEventArgs(control, If(value, "")))
+            RaiseEvent SetErrored(Me, New SetErroredEventArgs(control, value))
         End Sub
 
         ''' <summary>

@@ -285,7 +285,8 @@ Namespace Norroto.West.Core.Forms
         End Sub
 
         Private Sub _popupForm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles _popupForm.Paint
-            If _ownerForm Is Nothing = True Then Exit Sub
+            ' A hidden balloon is neither painted nor moved back.
+            If _ownerForm Is Nothing = True OrElse _isShowPopup = False Then Exit Sub
             ' With no text nothing is painted and neither the location nor the region changes.
             If _drawText Is Nothing = True Then Exit Sub
             If _drawText.Length = 0 Then Exit Sub
@@ -298,12 +299,11 @@ Namespace Norroto.West.Core.Forms
             Dim mode As Integer = 0
             Dim arrowPos As Integer = 0
             GetPopupBaseInfo(drawAreaSize, rect, mode, arrowPos)
-            ' The location is set on every paint. The form keeps the 1000 x 1000 size from
-            ' ShowInit and only its Region is trimmed, so a balloon plus shadow larger than that
-            ' is cut off.
+            ' The bounds are set on every paint: the form covers the balloon and its shadow, and
+            ' its Region trims it to their shape (Mono gives a window no shape).
             With _popupForm
                 'FORMの位置を調整する
-                .Location = New Point(rect.X, rect.Y)
+                .Bounds = New Rectangle(rect.X, rect.Y, rect.Width + DRAW_SHADOW_POS, rect.Height + DRAW_SHADOW_POS)
                 '枠部の影を描く為のBaloonを作成する
                 Dim sdwBalloonPath As GraphicsPath = _
                     CreateBallonPath(rect.Width, rect.Height, mode, arrowPos, DRAW_SHADOW_POS, DRAW_SHADOW_POS)
@@ -346,8 +346,7 @@ Namespace Norroto.West.Core.Forms
                 Dim oldRegion As Region = _popupForm.Region
                 Using sdwRegion As New Region(sdwBalloonPath)
                     ' The window region is the balloon united with its shadow, so the shadow
-                    ' stays visible and every other pixel of the 1000 x 1000 form is excluded
-                    ' from the window.
+                    ' stays visible and every other pixel of the form is excluded from the window.
                     popupRegion.Union(sdwRegion)
                     _popupForm.Region = popupRegion
                 End Using

@@ -1301,6 +1301,9 @@ Namespace Norroto.West.Core.Forms
                 ' Reads are converted too: Numeric drops commas, while zip and date formats return
                 ' formatted text. Validation, value storage and UserModified all see this
                 ' converted value, not the raw box contents.
+                ' While the format is put on or taken off, Text is the box's contents: the base
+                ' setter skips a value equal to Text, which would keep the box as it was (Mono).
+                If _isFormatting Then Return MyBase.Text
                 Return AutoFormatGetText()
             End Get
             Set(ByVal value As String)
@@ -1310,6 +1313,11 @@ Namespace Norroto.West.Core.Forms
                 MyBase.Text = AutoFormatSetText(value)
             End Set
         End Property
+
+        ''' <summary>
+        ''' True while AutoFormatEnter or AutoFormatLeave writes the box.
+        ''' </summary>
+        Private _isFormatting As Boolean
 
 #End Region
 
@@ -1470,7 +1478,12 @@ Namespace Norroto.West.Core.Forms
         ''' <remarks></remarks>
         Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
             '' ① フォーカスを得た時にフォーマットから外す
-            AutoFormatEnter()
+            _isFormatting = True
+            Try
+                AutoFormatEnter()
+            Finally
+                _isFormatting = False
+            End Try
 
             '' ② フォーカスを得た時に内容を選択状態にする初期設定
             If _isSelectAll = True Then
@@ -1501,7 +1514,12 @@ Namespace Norroto.West.Core.Forms
         Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
 
             '' ① フォーカスを離れた時にフォーマットを適用
-            AutoFormatLeave()
+            _isFormatting = True
+            Try
+                AutoFormatLeave()
+            Finally
+                _isFormatting = False
+            End Try
 
             '' ② フォーカスを離れる時の動作をtry～finallyの内にアクセスする
             _textForLeaving = Me.Text
