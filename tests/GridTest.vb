@@ -82,6 +82,12 @@ Public Class GridTest
         Assert.Equal("2,3,1", Codes())
         _frm.dgv.RowMove(False)
         Assert.Equal("2,1,3", Codes())
+        ' The cursor goes with the row moved up, so the next move takes the same row.
+        _frm.dgv.CurrentCell = _frm.dgv(0, 1)
+        _frm.dgv.RowMove(False)
+        Assert.Equal("1,2,3", Codes())
+        _frm.dgv.RowMoveMost(True)
+        Assert.Equal("2,3,1", Codes())
     End Sub
 
     Public Class Pick

@@ -1559,6 +1559,8 @@ Namespace Norroto.West.Core.Forms
                     Me.EndEdit()
                 End If
             End If
+            Dim currentCol As Integer = Me.CurrentCell.ColumnIndex
+            Dim movedIndex As Integer = If(isDown, Me.CurrentRow.Index + 1, Me.CurrentRow.Index - 1)
 
             Try
                 ' Rows are removed and inserted below, which moves the current cell, and the flag
@@ -1603,6 +1605,8 @@ Namespace Norroto.West.Core.Forms
                     End If
                 End If
 
+                ' The cursor follows the moved row, as in RowMoveMost.
+                Me.CurrentCell = Me.Item(currentCol, movedIndex)
                 ' The selection is reset to the whole moved row.
                 If Me.CurrentRow IsNot Nothing Then
                     Me.ClearSelection()
