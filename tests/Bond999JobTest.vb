@@ -214,6 +214,14 @@ Public Class Bond999JobTest
         Assert.Contains("missing.csv", Assert.Single(seen))
         Dim log = File.ReadAllText(_frm.SharedInfo.GetAppDataRoot() & "\NorrotoSystemError.log")
         Assert.Contains("FileNotFoundException", log)
+        ' A framework exception is logged only when it asks to be.
+        For Each isLog In {False, True}
+            Dim ex As New Norroto.West.Core.Exceptions.BaseException("isLog=" & isLog, isLog)
+            Assert.Contains("isLog=" & isLog, Assert.Single(Answer(Sub() _frm.SharedInfo.MyExHandler.OnThreadException(Nothing, New Threading.ThreadExceptionEventArgs(ex)), "OK")))
+        Next
+        log = File.ReadAllText(_frm.SharedInfo.GetAppDataRoot() & "\NorrotoSystemError.log")
+        Assert.DoesNotContain("isLog=False", log)
+        Assert.Contains("isLog=True", log)
     End Sub
 
 End Class

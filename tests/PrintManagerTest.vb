@@ -12,8 +12,7 @@ Public Class PrintManagerTest
 
     ''' <summary>A manager whose pages are drawn by a handler that writes the page number and honours the range.</summary>
     Private Function NewManager(ByVal key As String) As PrintManagerEx
-        ' The user chooses paper and tray: Mono reports other RawKinds for the printer's default paper
-        ' than for the same paper in its list, so the PrinterDefault modes never match a saved setting.
+        ' The user chooses paper and tray.
         Dim pm As New PrintManagerEx With {.PrintSettingAccessKey = key, .SettingModePaperSize = PrintSettingType.UserSelect, .SettingModePaperSource = PrintSettingType.UserSelect}
         AddHandler pm.PrintPageEx, Sub(sender, e, s)
                                        Dim first = If(s.PrintPageRange = PrintOrderSetting.PrintPageRangeList.OrderPage, s.OrderPageStart, 1)
@@ -38,16 +37,19 @@ Public Class PrintManagerTest
     End Function
 
     Private Function PrintedPdfPages(ByVal before As HashSet(Of String)) As Integer
+        Return System.Text.RegularExpressions.Regex.Matches(PrintedPdf(before), "/Type\s*/Page[^s]").Count
+    End Function
+
+    Private Function PrintedPdf(ByVal before As HashSet(Of String)) As String
         For i = 1 To 100
             Dim found = Directory.GetFiles(_pdfDir, "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
             If found.Count > 0 Then
                 Threading.Thread.Sleep(500)
-                Dim content = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(found(0)))
-                Return System.Text.RegularExpressions.Regex.Matches(content, "/Type\s*/Page[^s]").Count
+                Return System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(found(0)))
             End If
             Threading.Thread.Sleep(100)
         Next
-        Return -1
+        Return ""
     End Function
 
     <Fact>
@@ -84,6 +86,26 @@ Public Class PrintManagerTest
         FormTestHelper.WithDialogs(Sub() Assert.True(pm.Print(PrintPageExEventArgs.PrintTypeList.Print, 1, True, 2, 3)), AddressOf AnswerPrinting)
         Assert.Equal({"Print2", "Print3"}, _pages)
         Assert.Equal(2, PrintedPdfPages(before))
+    End Sub
+
+    <Fact>
+    Public Sub TheChosenPaperIsPrintedAndThePrinterDefaultIsKept()
+        Directory.CreateDirectory(_pdfDir)
+        Dim pm = NewManager("KEY5")
+        FormTestHelper.WithDialogs(Sub() Assert.True(pm.ShowPrintDialog()),
+                                   Function(f)
+                                       Dim paper = FormTestHelper.AllControls(f).OfType(Of ComboBox)().First(Function(c) c.Items.Cast(Of Object)().Any(Function(i) i.ToString() = "A5"))
+                                       paper.SelectedItem = paper.Items.Cast(Of Object)().First(Function(i) i.ToString() = "A5")
+                                       Return FormTestHelper.ClickButton(f, "OK")
+                                   End Function)
+        Dim before = New HashSet(Of String)(Directory.GetFiles(_pdfDir))
+        FormTestHelper.WithDialogs(Sub() Assert.True(pm.Print()), AddressOf AnswerPrinting)
+        Assert.Contains("/MediaBox [0 0 420 594]", PrintedPdf(before))
+        ' With the printer's default paper and tray, a setting just made prints without asking again.
+        Dim byDefault As New PrintManagerEx With {.PrintSettingAccessKey = "KEY6"}
+        AddHandler byDefault.PrintPageEx, Sub(sender, e, s) e.HasMorePages = False
+        Assert.True(ChoosePdfPrinter(byDefault))
+        FormTestHelper.WithDialogs(Sub() Assert.True(byDefault.Print()), AddressOf AnswerPrinting)
     End Sub
 
     <Fact>

@@ -151,6 +151,7 @@ Public Class YPackTest
         Assert.Equal(CanDeliveryResultList.OK, checker.CanDelivery(rows, "2025/12/01", "2025/12/03", "").ResultCode)
         ' 2026 row: level 02 (next day), slots from 04
         Assert.Equal(CanDeliveryResultList.TimeOver, checker.CanDelivery(rows, "2026/02/01", "2026/02/02", "02").ResultCode)
+        Assert.EndsWith("最短配達可能日時：2026/02/02 04。", checker.CanDelivery(rows, "2026/02/01", "2026/02/01", "").ErrorMessage)
         Assert.Equal(CanDeliveryResultList.OK, checker.CanDelivery(rows, "2026/02/01", "2026/02/02", "06").ResultCode)
         Assert.Equal("2026/02/02", checker.CanDelivery(rows, "2026/02/01", "2026/02/02", "06").DeliverySDate)
         ' no row for the sorting code, or none in force yet

@@ -23,6 +23,8 @@ Public Class Yubin7UtilityTest
     Public Sub CheckZipAddressMatchesTheAddressOfTheCode()
         Assert.True(Yubin7Utility.CheckZipAddress("100-0005", "東京都千代田区丸の内１－１"))
         Assert.True(Yubin7Utility.CheckZipAddress("1000005", "千代田区 丸の内"))
+        ' A spelling that the JIS lookup does not know is still checked against the code's address.
+        Assert.True(Yubin7Utility.CheckZipAddress("100-0005", "東京都千代田区丸ノ内１－１"))
         Assert.False(Yubin7Utility.CheckZipAddress("1000005", "大阪府千代田区丸の内"))
         Assert.False(Yubin7Utility.CheckZipAddress("4860842", "東京都千代田区丸の内"))
     End Sub

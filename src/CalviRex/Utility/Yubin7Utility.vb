@@ -464,8 +464,7 @@ Public Shared Function GetYu7DicVersion( _
 
         '直接コード(JISコード)と比較
         Dim zipList As System.Collections.ArrayList = GetJisCdList(SharedFormat.ZipUnF(zipCd))
-        ' The address is passed by reference, so the native side may rewrite the local copy. Only
-        ' the space-stripped copy is handed over.
+        ' Only the space-stripped copy of the address is handed over.
         If Yubin7JisCode(address, strJIS5Code, strZip7, strBarCode) > 0 Then
             If zipList.Contains(strJIS5Code.ToString) Then
                 'OK
@@ -483,7 +482,7 @@ Public Shared Function GetYu7DicVersion( _
         End If
 
         '住所をチェック
-        If GetAddress(zipCd, ken, cty, chou) Then
+        If GetAddress(SharedFormat.ZipUnF(zipCd), ken, cty, chou) Then
             ' Both sides of Or are always evaluated. The input may start with or without the
             ' prefecture. Using the header's example (愛知県, 春日井市, empty ward), "愛知県春日井市…" and
             ' "春日井市…" both pass. Note that chou holds the ward (Add3), not the town, and the
@@ -1007,8 +1006,6 @@ Public Shared Function GetYu7DicVersion( _
             Dim base As String = ""
 
             ' The base city is passed empty; the declaration's header marks it as optional.
-            ' srcCmpName is passed by reference, so the native side may rewrite the local copy
-            ' between passes.
             nRet = GetCmpCode(i, srcCmpName, base, 0, strZip5, strZip7, strJis5Code, strKen, strCty1, strCty2, strTwn, strTwnExt, strProperName)
 
             If nFindFirst = 1 Then

@@ -38,7 +38,8 @@ Namespace Norroto.West.Core.Errors
         ''' </summary>
         Protected Overridable Sub CatchError(ByVal ex As Exception, ByVal isConsole As Boolean)
             If ex Is Nothing Then Return
-            If IsExportLog AndAlso LogFilePath.Length > 0 Then
+            ' A framework exception is logged only when its IsLog is True.
+            If IsExportLog AndAlso LogFilePath.Length > 0 AndAlso Not (TypeOf ex Is Exceptions.BaseException AndAlso Not CType(ex, Exceptions.BaseException).IsLog) Then
                 Dim sb As New StringBuilder
                 sb.Append("[").Append(DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss")).Append("] ")
                 sb.AppendLine(ex.ToString())

@@ -3281,7 +3281,7 @@ Namespace Norroto.West.Core.Forms
                 Dim clmText As DataGridViewTextBoxColumnExBase = _
                         CType(Me.Columns(e.ColumnIndex), DataGridViewTextBoxColumnExBase)
 
-                ' Me(col, row) goes through ItemStr, so this is the text before any truncation.
+                ' ItemStr gives the cell's text before any truncation.
                 Dim cellValue As String = Me.ItemStr(e.ColumnIndex, e.RowIndex)
 
                 ' For Numeric columns this resets MaxInputLength to 32767 before the byte check

@@ -375,8 +375,9 @@ Namespace Norroto.West.Core.Forms
             With Me._pDocument
                 .PrinterSettings.PrinterName = Me._readPrintSetting.MyPrinterName
                 ' The printer's paper size is applied only when exactly one entry has the stored
-                ' RawKind. With zero or several matches the printer default stays.
-                Dim ps As IEnumerable(Of PaperSize) = From x As PaperSize In .PrinterSettings.PaperSizes Where x.RawKind = Me._readPrintSetting.MyPaperSize
+                ' name and RawKind, as ExistsPrintInfo matches it (Mono gives most papers RawKind 0).
+                ' With zero or several matches the printer default stays.
+                Dim ps As IEnumerable(Of PaperSize) = From x As PaperSize In .PrinterSettings.PaperSizes Where x.PaperName = Me._readPrintSetting.MyPaperSizeName AndAlso x.RawKind = Me._readPrintSetting.MyPaperSize
                 If ps.Count = 1 Then .DefaultPageSettings.PaperSize = ps.First
                 Dim pso As IEnumerable(Of PaperSource) = From x As PaperSource In .PrinterSettings.PaperSources Where x.RawKind = Me._readPrintSetting.MyPaperSource
                 If pso.Count = 1 Then .DefaultPageSettings.PaperSource = pso.First
@@ -487,8 +488,10 @@ Namespace Norroto.West.Core.Forms
                     pd.PrinterSettings.PrinterName = .MyPrinterName
                     ' In PrinterDefault mode the stored RawKind is overwritten on every read with
                     ' the printer's current default. The saved value is never used in that mode.
+                    ' The paper's RawKind is its entry's in the printer's paper list (Mono gives the
+                    ' default paper another one).
                     If SettingModePaperSize = PrintSettingType.PrinterDefault Then
-                        .MyPaperSize = pd.DefaultPageSettings.PaperSize.RawKind
+                        .MyPaperSize = (From x As PaperSize In pd.PrinterSettings.PaperSizes Where x.PaperName = pd.DefaultPageSettings.PaperSize.PaperName Select x.RawKind).DefaultIfEmpty(pd.DefaultPageSettings.PaperSize.RawKind).First()
                     End If
                     If SettingModePaperSource = PrintSettingType.PrinterDefault Then
                         .MyPaperSource = pd.DefaultPageSettings.PaperSource.RawKind
