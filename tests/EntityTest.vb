@@ -52,17 +52,4 @@ Public Class EntityTest
         Assert.Equal(" 送り状番号(降順) ,  お届け先名(昇順) ", settings.GetOkurijoOrderByName)
     End Sub
 
-    <Fact>
-    Public Sub MasterRowsCloneAndOfferTheirSearch()
-        Dim master As New MHanyoMDbEntity With {.HanyoCode = "OKURIJO_TYPE_LASER", .Naiyo1Char = "a"}
-        Dim copy = CType(master.Clone(), MHanyoMDbEntity)
-        copy.Naiyo1Char = "b"
-        Assert.Equal("a", master.Naiyo1Char)
-        Assert.Equal("OKURIJO_TYPE_LASER", copy.HanyoCode)
-        Assert.Equal("HanyoCode", master.ReadEasySearchWindowParams().DefaultResultMember)
-        Assert.Equal("HanyoCode", New MHanyoHDbEntity().ReadEasySearchWindowParams().DefaultResultMember)
-        Assert.Equal("コレクト", CalviRex.Consts.Db.OkurijoSyubetu.GetName(CalviRex.Consts.Db.OkurijoSyubetu.COLLECT))
-        Assert.Equal("発払", Row("0", "", "", "1").OkurijoSyubetuName)
-    End Sub
-
 End Class

@@ -9,10 +9,7 @@ Namespace MultiLanguage
     ''' 文字コードの判定結果です。
     ''' </summary>
     Public Structure tagDetectEncodingInfo
-        Public nLangID As UInteger
         Public nCodePage As UInteger
-        Public nDocPercent As Integer
-        Public nConfidence As Integer
     End Structure
 
     Public Interface IMultiLanguage2
@@ -38,8 +35,6 @@ Namespace MultiLanguage
                 If detail.Encoding Is Nothing Then Continue For
                 Dim info As New tagDetectEncodingInfo
                 info.nCodePage = CUInt(detail.Encoding.CodePage)
-                info.nConfidence = CInt(detail.Confidence * 100)
-                info.nDocPercent = 100
                 Unsafe.Add(encoding, found) = info
                 found += 1
             Next

@@ -5,7 +5,6 @@ Namespace Norroto.West.Core.Collections
     Public Class DictionaryList(Of TKey, TValue)
 
         Private ReadOnly _keys As New List(Of TKey)
-        Private ReadOnly _values As New List(Of TValue)
 
         ''' <summary>
         ''' キーと値を末尾に追加します。既に存在するキーは追加できません。
@@ -15,12 +14,10 @@ Namespace Norroto.West.Core.Collections
                 Throw New ArgumentException("同じキーが既に追加されています。", "key")
             End If
             _keys.Add(key)
-            _values.Add(value)
         End Sub
 
         Public Sub Clear()
             _keys.Clear()
-            _values.Clear()
         End Sub
 
         ''' <summary>

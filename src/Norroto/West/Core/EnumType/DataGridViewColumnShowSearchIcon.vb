@@ -5,6 +5,5 @@ Namespace Norroto.West.Core.EnumType
     Public Enum DataGridViewColumnShowSearchIcon
         Auto
         Show
-        Hide
     End Enum
 End Namespace

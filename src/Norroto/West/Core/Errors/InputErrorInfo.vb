@@ -15,13 +15,6 @@ Namespace Norroto.West.Core.Errors
         End Sub
 
         ''' <summary>
-        ''' エラーメッセージをクリアします。
-        ''' </summary>
-        Public Sub Clear()
-            _errorMessageList.Clear()
-        End Sub
-
-        ''' <summary>
         ''' エラーメッセージの件数です。
         ''' </summary>
         Public ReadOnly Property ErrorCount() As Integer

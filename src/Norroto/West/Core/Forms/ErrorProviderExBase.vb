@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports Norroto.West.Core.Errors
 
 Namespace Norroto.West.Core.Forms
@@ -15,10 +14,6 @@ Namespace Norroto.West.Core.Forms
 
         Public Sub New()
             MyBase.New()
-        End Sub
-
-        Public Sub New(ByVal container As IContainer)
-            MyBase.New(container)
         End Sub
 
         Public Shadows Sub SetError(ByVal control As Control, ByVal value As String)

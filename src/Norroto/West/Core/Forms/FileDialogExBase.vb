@@ -6,17 +6,10 @@ Imports Norroto.West.Core.Entity
 Namespace Norroto.West.Core.Forms
     ''' <summary>
     ''' ファイル選択ダイアログと表示コントロールを連携させ、選択したパスをアクセスキーごとに保存するコンポーネントの基底です。
-    ''' 保存先は [保存フォルダ]\[FilePathSaveFilePf][FilePathAccessKey][連携コントロール名].xml です。
+    ''' 保存先は [ローカルアプリケーションデータ][FilePathSaveDir]\FilePath[FilePathAccessKey][連携コントロール名].xml です。
     ''' </summary>
     Public MustInherit Class FileDialogExBase
         Inherits Component
-
-        Public Enum FilePathSaveDirModeList
-            Normal = 0
-            ApplicationData
-            LocalApplicationData
-            MyProgram
-        End Enum
 
         Private _filePathLinkControl As Control
 
@@ -50,22 +43,10 @@ Namespace Norroto.West.Core.Forms
         Public Property FilePathAccessKey() As String = ""
 
         ''' <summary>
-        ''' 保存フォルダの基準です。
-        ''' </summary>
-        <Category("Extend - 保存設定"), DefaultValue(GetType(FilePathSaveDirModeList), "LocalApplicationData")> _
-        Public Overridable Property FilePathSaveDirMode() As FilePathSaveDirModeList = FilePathSaveDirModeList.LocalApplicationData
-
-        ''' <summary>
-        ''' 保存フォルダの基準からの相対パスです。
+        ''' ローカルアプリケーションデータのフォルダからの相対パスです。
         ''' </summary>
         <Category("Extend - 保存設定"), DefaultValue("")> _
         Public Overridable Property FilePathSaveDir() As String = ""
-
-        ''' <summary>
-        ''' 保存ファイル名の接頭辞です。
-        ''' </summary>
-        <Category("Extend - 保存設定"), DefaultValue("FilePath")> _
-        Public Property FilePathSaveFilePf() As String = "FilePath"
 
         ''' <summary>
         ''' 連携コントロールの文字列(なければダイアログで選択したパス)を保存します。
@@ -95,14 +76,10 @@ Namespace Norroto.West.Core.Forms
             End If
         End Sub
 
-        Public Function ShowDialog(ByVal isSave As Boolean) As DialogResult
-            Return ShowDialog(isSave, Nothing)
-        End Function
-
         ''' <summary>
         ''' ダイアログを表示します。OKの場合は選択したパスを連携コントロールに設定し、isSave=Trueなら保存します。
         ''' </summary>
-        Public Function ShowDialog(ByVal isSave As Boolean, ByVal owner As IWin32Window) As DialogResult
+        Public Function ShowDialog(ByVal isSave As Boolean) As DialogResult
             If _filePathLinkControl IsNot Nothing AndAlso _filePathLinkControl.Text.Length <> 0 Then
                 Try
                     Dim dir = Path.GetDirectoryName(_filePathLinkControl.Text)
@@ -111,7 +88,7 @@ Namespace Norroto.West.Core.Forms
                 Catch ex As ArgumentException
                 End Try
             End If
-            Dim result As DialogResult = If(owner Is Nothing, MyFileDialog.ShowDialog(), MyFileDialog.ShowDialog(owner))
+            Dim result As DialogResult = MyFileDialog.ShowDialog()
             If result <> DialogResult.OK Then Return result
             If _filePathLinkControl IsNot Nothing Then
                 _filePathLinkControl.Text = MyFileDialog.FileName
@@ -129,21 +106,12 @@ Namespace Norroto.West.Core.Forms
         End Sub
 
         Private Function MyFPathDirPath() As String
-            Select Case FilePathSaveDirMode
-                Case FilePathSaveDirModeList.ApplicationData
-                    Return SharedApplication.GetSpFolderApplicationData() & FilePathSaveDir
-                Case FilePathSaveDirModeList.LocalApplicationData
-                    Return SharedApplication.GetSpFolderLocalApplicationData() & FilePathSaveDir
-                Case FilePathSaveDirModeList.MyProgram
-                    Return Application.StartupPath & FilePathSaveDir
-                Case Else
-                    Return FilePathSaveDir
-            End Select
+            Return SharedApplication.GetSpFolderLocalApplicationData() & FilePathSaveDir
         End Function
 
         Private Function MyFPathFullPath() As String
             Dim linkName As String = If(_filePathLinkControl Is Nothing, "", _filePathLinkControl.Name)
-            Return MyFPathDirPath() & "\" & FilePathSaveFilePf & FilePathAccessKey & linkName & ".xml"
+            Return MyFPathDirPath() & "\FilePath" & FilePathAccessKey & linkName & ".xml"
         End Function
 
     End Class

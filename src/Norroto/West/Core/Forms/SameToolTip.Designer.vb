@@ -17,11 +17,6 @@ Namespace Norroto.West.Core.Forms
             AddHandler Me.Disposed, AddressOf SameToolTip_Disposed
         End Sub
 
-        Public Sub New(ByVal container As System.ComponentModel.IContainer)
-            MyClass.New()
-            container.Add(Me)
-        End Sub
-
         ''' <summary>
         ''' コントロール(セルを指定した場合はそのセル)を指す吹き出しを表示します。ShowInitの後に使用します。
         ''' </summary>

@@ -12,11 +12,6 @@ Namespace Norroto.West.Core.Forms
         Public Sub New()
         End Sub
 
-        Public Sub New(ByVal container As IContainer)
-            MyClass.New()
-            container.Add(Me)
-        End Sub
-
         <Category("連携"), DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
         Public ReadOnly Property MySaveFileDialog() As SaveFileDialog
             Get

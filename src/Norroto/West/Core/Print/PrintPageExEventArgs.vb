@@ -6,9 +6,9 @@ Namespace Norroto.West.Core.Print
         Inherits EventArgs
 
         Public Enum PrintTypeList
-            PreView = 0
-            Print = 2
-            PreViewPrint = 3
+            PreView
+            Print
+            PreViewPrint
         End Enum
 
         Public Property PrintType As PrintTypeList
