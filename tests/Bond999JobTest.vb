@@ -164,6 +164,26 @@ Public Class Bond999JobTest
         _frm.btnFnc09.PerformClick()
         _frm.btnFnc21.PerformClick()
         Assert.Equal("c,3/a,1/b,2", GridText())
+        ' The box is still checked, so the columns of the new extraction sort.
+        Assert.All(_frm.dgvCsv.Columns.Cast(Of DataGridViewColumn)(), Sub(c) Assert.Equal(DataGridViewColumnSortMode.Automatic, c.SortMode))
+    End Sub
+
+    <Fact>
+    Public Sub ASortedGridMarksAndInsertsAtTheRowsItShows()
+        Extract("c,3" & vbCrLf & "a,1" & ChrW(7) & vbCrLf & "b,2" & vbCrLf)
+        _frm.chkColumnSort.Checked = True
+        _frm.dgvCsv.Sort(_frm.dgvCsv.Columns(0), ComponentModel.ListSortDirection.Ascending)
+        Dim seen = Answer(Sub() _frm.btnFnc04.PerformClick(), "閉じる")
+        Assert.Contains("行:2 列:2", Assert.Single(seen))
+        Assert.Equal("a", _frm.dgvCsv(0, 0).Value)
+        Assert.Equal(Color.Red, _frm.dgvCsv(1, 0).Style.BackColor)
+        Assert.NotEqual(Color.Red, _frm.dgvCsv(1, 1).Style.BackColor)
+        ' The cursor on c (grid row 3, table row 1): the blank row goes before c in the output.
+        _frm.dgvCsv.CurrentCell = _frm.dgvCsv(0, 2)
+        _frm.btnFnc05.PerformClick()
+        Answer(Sub() _frm.btnFnc01.PerformClick(), "はい", "Yes", "OK")
+        Assert.Equal(""""",""""" & vbCrLf & """c"",""3""" & vbCrLf & """a"",""1" & ChrW(7) & """" & vbCrLf & """b"",""2""" & vbCrLf,
+                     File.ReadAllText(Path.Combine(_root, "【結果】sample.csv"), FormTestHelper.Sjis))
     End Sub
 
     <Fact>

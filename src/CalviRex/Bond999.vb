@@ -69,8 +69,13 @@ Public Class Bond999
                 Dim data As String = csvRow.Item(col).ToString()
                 For i As Integer = 0 To data.Length - 1
                     If CharacterCode.ExistsControlCharacter(data.Chars(i)) Then
-                        ' Row and column are DataTable positions, also used as grid indexes.
-                        dgvCsv(col, row).Style.BackColor = Color.Red
+                        ' The cell of the grid row that shows this DataRow; on a sorted grid its index
+                        ' differs from the table's. The message below gives the table's row.
+                        For Each gridRow As System.Windows.Forms.DataGridViewRow In dgvCsv.Rows
+                            If TypeOf gridRow.DataBoundItem Is DataRowView AndAlso CType(gridRow.DataBoundItem, DataRowView).Row Is csvRow Then
+                                gridRow.Cells(col).Style.BackColor = Color.Red
+                            End If
+                        Next
 
                         Dim msg As New StringBuilder
                         msg.Append("行:").Append((row + 1).ToString()).Append(" ")
@@ -226,11 +231,10 @@ Public Class Bond999
         End While
         parser.Close()
 
-        ' Sorting starts off for every column. The checkbox flips each column's mode rather than
-        ' reading its Checked value.
+        ' Each column's sorting follows 列ソート有効, which flips it when checked or unchecked.
         dgvCsv.DataSource = csvRecords
         For Each dc As System.Windows.Forms.DataGridViewColumn In dgvCsv.Columns
-            dc.SortMode = DataGridViewColumnSortMode.NotSortable
+            dc.SortMode = If(chkColumnSort.Checked, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
         Next
 
         InputAreaMoveNext()
@@ -252,9 +256,11 @@ Public Class Bond999
     Private Sub btnFnc05_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFnc05.Click
         ' 行追加
         Dim row As DataRow = csvRecords.NewRow
-        ' The blank row is inserted above the first selected cell's row, so at least one cell must
-        ' be selected.
-        csvRecords.Rows.InsertAt(row, dgvCsv.SelectedCells(0).RowIndex)
+        ' The blank row is inserted above the DataRow that the first selected cell's row shows, so
+        ' at least one cell must be selected. The new-row line shows none and adds at the end.
+        Dim pos As Integer = dgvCsv.SelectedCells(0).RowIndex
+        If Not dgvCsv.Rows(pos).IsNewRow Then pos = csvRecords.Rows.IndexOf(CType(dgvCsv.Rows(pos).DataBoundItem, DataRowView).Row)
+        csvRecords.Rows.InsertAt(row, pos)
     End Sub
 
     Private Sub btnFnc06_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFnc06.Click
