@@ -60,6 +60,25 @@ Public Class GridTest
     End Sub
 
     <Fact>
+    Public Sub EnterInTheNewRowOfAnUnboundGridChecksTheCellAndMovesAlongItsRow()
+        _frm.dgv.DataSource = Nothing
+        _frm.colCode.MinInputLength = 2
+        _frm.dgv.Focus()
+        _frm.dgv.CurrentCell = _frm.dgv(0, 0)
+        _frm.dgv.BeginEdit(True)
+        FormTestHelper.UserType(_frm.dgv.EditingControl, "12")
+        FormTestHelper.UserKey(_frm.dgv.EditingControl, Keys.Enter)
+        Assert.Equal(New Point(1, 0), _frm.dgv.CurrentCellAddress)
+        Assert.Equal("12", _frm.dgv(0, 0).Value)
+        _frm.dgv.CurrentCell = _frm.dgv(0, 1)
+        _frm.dgv.BeginEdit(True)
+        FormTestHelper.UserType(_frm.dgv.EditingControl, "3")
+        FormTestHelper.UserKey(_frm.dgv.EditingControl, Keys.Enter)
+        Assert.Equal(New Point(0, 1), _frm.dgv.CurrentCellAddress)
+        Assert.NotEqual("", _frm.dgv(0, 1).ErrorText)
+    End Sub
+
+    <Fact>
     Public Sub TypingIsFilteredByTheColumnCheck()
         _frm.dgv.Focus()
         _frm.dgv.CurrentCell = _frm.dgv(0, 0)

@@ -3114,6 +3114,9 @@ Namespace Norroto.West.Core.Forms
                                 End If
                             End If
 
+                            ' The edited cell is kept: under Mono, EndEdit in the new row of an
+                            ' unbound grid already moves the current cell to the next new-row line.
+                            Dim edited As Point = Me.CurrentCellAddress
                             Try
                                 ' When the value cannot be committed, the key is consumed and the
                                 ' cursor stays.
@@ -3125,20 +3128,20 @@ Namespace Norroto.West.Core.Forms
                             If _runErrorCheck = ControlErrorCheckMode.AllCheck Then
                                 ' isUserInput is True so the per-column uniqueness check runs for
                                 ' this edit.
-                                If Not Me.ErrorCheckCell( _
-                                    Me.CurrentCellAddress.X, Me.CurrentCellAddress.Y, beforeValue, True) Then
+                                If Not Me.ErrorCheckCell(edited.X, edited.Y, beforeValue, True) Then
+                                    Me.CurrentCell = Me.Item(edited.X, edited.Y)
                                     Dim userEditErrorE As New CellUserEditErrorEventArgs(Me.CurrentCell)
                                     RaiseEvent CellUserEditError(Me, userEditErrorE)
-                                    ' On error the cursor stays on the cell and CellUserEditError
-                                    ' is raised instead of moving.
+                                    ' On error the cursor stays on (or goes back to) the cell and
+                                    ' CellUserEditError is raised instead of moving.
                                     Return True
                                 End If
                             End If
 
                             If SharedKeyboard.ShiftKeyDown() = True Then
-                                SelectBackCell()
+                                SelectBackCell(edited.X, edited.Y)
                             Else
-                                SelectNextCell()
+                                SelectNextCell(edited.X, edited.Y)
                             End If
                             Return True
                         End If
