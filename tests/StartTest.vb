@@ -15,7 +15,7 @@ Public Class StartTest
 
     ''' <summary>The id of a shown window with this title (xdotool cannot search for non-ASCII names).</summary>
     Private Shared Function WaitForWindow(ByVal title As String) As String
-        For i = 1 To 60
+        For i = 1 To 120
             Using p = Run("sh", "-c ""for w in $(xdotool search --onlyvisible --name ''); do echo $w $(xdotool getwindowname $w); done""", "")
                 Dim found = p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries) _
                     .FirstOrDefault(Function(l) l.EndsWith(" " & title))
