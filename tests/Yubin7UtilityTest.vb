@@ -25,8 +25,23 @@ Public Class Yubin7UtilityTest
         Assert.True(Yubin7Utility.CheckZipAddress("1000005", "千代田区 丸の内"))
         ' A spelling that the JIS lookup does not know is still checked against the code's address.
         Assert.True(Yubin7Utility.CheckZipAddress("100-0005", "東京都千代田区丸ノ内１－１"))
+        Assert.True(Yubin7Utility.CheckZipAddress("100-0005", "東京都 千代田区丸ノ内１－１"))
         Assert.False(Yubin7Utility.CheckZipAddress("1000005", "大阪府千代田区丸の内"))
         Assert.False(Yubin7Utility.CheckZipAddress("4860842", "東京都千代田区丸の内"))
+    End Sub
+
+    <Fact>
+    Public Sub AClosedDictionaryFindsNothingAndEnds()
+        Yubin7Utility.AdvZipClose()
+        Try
+            Dim ken As String = Nothing, cty1 As String = Nothing, cty2 As String = Nothing
+            Assert.False(Yubin7Utility.GetAddress("4860842", ken, cty1, cty2))
+            Dim search = Task.Run(Function() Yubin7Utility.SearchAddress("100", "丸の内"))
+            Assert.True(search.Wait(TimeSpan.FromSeconds(10)))
+            Assert.Empty(search.Result)
+        Finally
+            Yubin7Utility.AdvZipOpen()
+        End Try
     End Sub
 
     <Fact>

@@ -445,8 +445,8 @@ Public Shared Function GetYu7DicVersion( _
     Public Shared Function CheckZipAddress(ByVal zipCd As String, ByVal inputAddress As String) As Boolean
 
         Dim address As String
-        ' Half-width and full-width spaces are removed only for the dictionary lookup. The prefix
-        ' test further down uses inputAddress unchanged.
+        ' Half-width and full-width spaces are removed for the dictionary lookup and the prefix
+        ' test further down.
         address = inputAddress.Replace(" ", "").Replace("　", "")
 
         ' Each StringBuilder offers 512 characters of capacity to the native call, which writes
@@ -486,8 +486,8 @@ Public Shared Function GetYu7DicVersion( _
             ' Both sides of Or are always evaluated. The input may start with or without the
             ' prefecture. Using the header's example (愛知県, 春日井市, empty ward), "愛知県春日井市…" and
             ' "春日井市…" both pass. Note that chou holds the ward (Add3), not the town, and the
-            ' original input with its spaces is tested here.
-            If inputAddress.StartsWith(ken & cty & chou) Or inputAddress.StartsWith(cty & chou) Then
+            ' input is tested here with its spaces removed.
+            If address.StartsWith(ken & cty & chou) Or address.StartsWith(cty & chou) Then
                 'OK
                 Return True
             End If
@@ -530,10 +530,10 @@ Public Shared Function GetYu7DicVersion( _
         Dim strBarCode As New System.Text.StringBuilder(buffSize)
         Dim JisCode As String = ""
 
-        ' The loop ends only when the native call returns 0. GetZipAddress is documented to return
+        ' The loop ends when the native call returns 0 or less. GetZipAddress is documented to return
         ' -1 when AdvZipOpen has not been called, and this class never calls AdvZipOpen, so
         ' callers must open the dictionary first.
-        Do While nRet <> 0
+        Do While nRet > 0
 
             ' The first call passes fFindFirst = 1 and later calls pass 0. No handle is passed, so
             ' the search position is kept inside the native library, and two enumerations of the
@@ -544,7 +544,7 @@ Public Shared Function GetYu7DicVersion( _
                 nFindFirst = 0
             End If
 
-            If nRet <> 0 Then
+            If nRet > 0 Then
 
                 '取り出した情報をもとに５桁コード(JISコード)を調べる
                 nGet = Yubin7JisCode(strKen.ToString & strCty1.ToString & strCty2.ToString & strTwn.ToString & strTwnExt.ToString, strJIS5Code, strZip7_1, strBarCode)
@@ -597,9 +597,9 @@ Public Shared Function GetYu7DicVersion( _
 
         Dim JIS As String = ""
 
-        ' Every path through the body leaves nRet at 0 after the first pass. The body therefore
+        ' Every path through the body leaves nRet at 0 or below after the first pass. The body therefore
         ' runs once and returns at most one record.
-        Do While nRet <> 0
+        Do While nRet > 0
 
             nRet = GetZipAddress(nFindFirst, zip, strZip5, strZip7, strKen, strCty1, strCty2, strTwn, strTwnExt)
 
@@ -620,7 +620,7 @@ Public Shared Function GetYu7DicVersion( _
 
 
             '一個のみ採用
-            If nRet <> 0 Then
+            If nRet > 0 Then
 
                 ' On failure Add1 to Add3 are never assigned, so ByRef callers keep whatever they
                 ' passed in.
@@ -668,8 +668,8 @@ Public Shared Function GetYu7DicVersion( _
         Dim strTwnExt As New System.Text.StringBuilder(buffSize)
         Dim strProperName As New System.Text.StringBuilder(buffSize)
 
-        ' Termination depends only on GetZipAddressCmp returning 0.
-        Do While nRet <> 0
+        ' Termination depends only on GetZipAddressCmp returning 0 or less.
+        Do While nRet > 0
 
             '第一引き数に GetZipDecision() の第五引数は影響しない
             nRet = GetZipAddressCmp(nFindFirst, zip, strZip5, strZip7, strKen, strCty1, strCty2, strTwn, strTwnExt, strProperName)
@@ -678,7 +678,7 @@ Public Shared Function GetYu7DicVersion( _
                 nFindFirst = 0
             End If
 
-            If nRet <> 0 Then
+            If nRet > 0 Then
 
                 '取り出した情報をもとに５桁コード(JISコード)を調べる
 
@@ -783,7 +783,7 @@ Public Shared Function GetYu7DicVersion( _
         Dim JisCode As String = ""
 
 
-        Do While nRet <> 0
+        Do While nRet > 0
 
             ' GetZipAddress2 also returns the kana fields, which the company-name search does not.
             nRet = GetZipAddress2(nFindFirst, zip, strZip5, strZip7, strKen, strCty1, strCty2, strTwn, strTwnExt, strKenK, strCty1K, strCty2K, strTwnK, strTwnExtK)
@@ -792,7 +792,7 @@ Public Shared Function GetYu7DicVersion( _
                 nFindFirst = 0
             End If
 
-            If nRet <> 0 Then
+            If nRet > 0 Then
 
                 '取り出した情報をもとに住所管理クラスを作成する
                 Dim et As New Entity.WorkEntity.WkEntityAddress
@@ -857,7 +857,7 @@ Public Shared Function GetYu7DicVersion( _
         Dim strTwnExtK As New System.Text.StringBuilder(buffSize)
 
 
-        Do While nRet <> 0
+        Do While nRet > 0
 
             ' GetAllAddress takes no search key. The filtering by addr happens only in managed
             ' code below.
@@ -868,7 +868,7 @@ Public Shared Function GetYu7DicVersion( _
             End If
 
             ' Records not containing addr are skipped, but the enumeration carries on to the end.
-            If nRet <> 0 Then
+            If nRet > 0 Then
 
                 Dim ad As String = strKen.ToString & strCty1.ToString & strCty2.ToString & strTwn.ToString & strTwnExt.ToString
                 ' This uses String.IndexOf(String), which compares with the current culture. Every
@@ -931,17 +931,17 @@ Public Shared Function GetYu7DicVersion( _
         Dim strCmpName As New System.Text.StringBuilder(buffSize)
 
 
-        Do While nRet <> 0
+        Do While nRet > 0
 
             ' This uses the same first-then-continue protocol as the plain search. Records are
-            ' read until the call returns 0.
+            ' read until the call returns 0 or less.
             nRet = GetZipAddressCmp(nFindFirst, zip, strZip5, strZip7, strKen, strCty1, strCty2, strTwn, strTwnExt, strCmpName)
 
             If nFindFirst = 1 Then
                 nFindFirst = 0
             End If
 
-            If nRet <> 0 Then
+            If nRet > 0 Then
 
                 '取り出した情報をもとに住所管理クラスを作成する
                 Dim et As New Entity.WorkEntity.WkEntityAddress
