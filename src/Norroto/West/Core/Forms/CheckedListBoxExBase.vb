@@ -614,7 +614,7 @@ Namespace Norroto.West.Core.Forms
 
             Me.ItemClear()
 
-            If _dataSourceEx Is Nothing Then
+            If _dataSourceEx Is Nothing OrElse _dataSourceEx.Count = 0 Then
                 Exit Sub
             End If
 
