@@ -209,7 +209,7 @@ Namespace Norroto.West.Core.Forms
             End Get
             Set(ByVal value As Boolean)
                 MyBase.Visible = value
-                OnEnabledAnyChanged(New EventArgs)
+                OnVisibleAnyChanged(New EventArgs)
             End Set
         End Property
 
@@ -953,8 +953,13 @@ Namespace Norroto.West.Core.Forms
             Dim rtn As String = MyForm.ControlValueRead(Me)
             If rtn IsNot Nothing Then
                 If Me.DropDownStyle = ComboBoxStyle.DropDownList Then
-                    If Me.IsValueMember(rtn) Then
-                        Me.SelectedValue = rtn
+                    If _findIndexValueMember IsNot Nothing Then
+                        For Each key As Object In _findIndexValueMember.Keys
+                            If key.ToString = rtn Then
+                                Me.SelectedValue = key
+                                Exit For
+                            End If
+                        Next
                     End If
                 Else
                     Me.Text = rtn
@@ -1576,7 +1581,7 @@ Namespace Norroto.West.Core.Forms
 
             Select Case setting.LinkAction
                 Case ComboChangeItemLinkSetting.LinkActionList.DisplayMemberToText
-                    Me.CilActionWriteText(setting, Me.SelectedText)
+                    Me.CilActionWriteText(setting, Me.GetItemText(Me.SelectedItem))
                 Case ComboChangeItemLinkSetting.LinkActionList.ValueMemberToText
                     Me.CilActionWriteText(setting, Me.SelectedValue)
                 Case ComboChangeItemLinkSetting.LinkActionList.MColumn1DisplayMemberToText
@@ -1697,10 +1702,10 @@ Namespace Norroto.West.Core.Forms
                     If SharedCheck.IsNumber(MyBase.Text) = False Then Exit Sub
                     If MyBase.Text.Length <= 1 Then Exit Sub
 
-                    ' Trim removes zeros from both ends of every character except the last one,
+                    ' TrimStart removes leading zeros from every character except the last one,
                     ' which is kept so an all-zero value stays one digit. Example: "00042" gives
                     ' "4" & "2" = "42", and "000" gives "" & "0" = "0".
-                    val = MyBase.Text.Substring(0, MyBase.Text.Length - 1).Trim("0"c) & MyBase.Text.Substring((MyBase.Text.Length - 1))
+                    val = MyBase.Text.Substring(0, MyBase.Text.Length - 1).TrimStart("0"c) & MyBase.Text.Substring((MyBase.Text.Length - 1))
 
                 Case AutoFormatList.UserFormat
                     Dim eve As New UserFormatEnterEventArgs(MyBase.Text)
