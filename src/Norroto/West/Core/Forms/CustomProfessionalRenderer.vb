@@ -22,16 +22,16 @@ Public Class CustomProfessionalRenderer
     ''' <summary>
     ''' The designer and PropertyGrid find each ShouldSerialize method by name, so its name must
     ''' match the property exactly. A colour is persisted only while it differs from
-    ''' SystemColors.Control.
+    ''' its initial value.
     ''' </summary>
     Protected Function ShouldSerializeMyToolStripGradientBegin() As Boolean
-        Return _myToolStripGradientBegin <> SystemColors.Control
+        Return _myToolStripGradientBegin <> Color.AliceBlue
     End Function
     Protected Function ShouldSerializeMyToolStripGradientMiddle() As Boolean
-        Return _myToolStripGradientMiddle <> SystemColors.Control
+        Return _myToolStripGradientMiddle <> Color.LightBlue
     End Function
     Protected Function ShouldSerializeMyToolStripGradientEnd() As Boolean
-        Return _myToolStripGradientEnd <> SystemColors.Control
+        Return _myToolStripGradientEnd <> Color.SteelBlue
     End Function
     Protected Function ShouldSerializeMyToolStripPanelGradientBegin() As Boolean
         Return _myToolStripPanelGradientBegin <> SystemColors.Control
