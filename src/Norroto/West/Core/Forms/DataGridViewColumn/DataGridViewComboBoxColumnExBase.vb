@@ -113,7 +113,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
         ''' </summary>
         ''' <remarks>行の必須入力チェックで空欄と判定する値を設定します</remarks>
         <Description("自動行削除で未入力と判断される値を設定してください。")> _
-        <DefaultValue(True)> _
+        <DefaultValue("")> _
         <Category("Extend - 動作")> _
         <Browsable(True)> _
         Public Property IsJudgeDeleteEmptyValue() As String Implements IDeleteEmptyRows.IsJudgeDeleteEmptyValue
@@ -529,6 +529,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             c.MultiColumnSetting4 = Me.MultiColumnSetting4
             c.DropDownStyle = Me.DropDownStyle
             ' 検索
+            c.ShowSearchIcon = Me.ShowSearchIcon
             c.ControlSearchMode = Me.ControlSearchMode
             ' Assigned through the protected setter because EasySearchParams itself has no setter.
             c.SetEasySearchParams = Me.EasySearchParams
