@@ -200,7 +200,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
         <System.ComponentModel.Browsable(True), _
             System.ComponentModel.Category("Extend - 動作"), _
             System.ComponentModel.Description("自動行削除で未入力と判断される値を設定してください。"), _
-            System.ComponentModel.DefaultValue(True)> _
+            System.ComponentModel.DefaultValue("")> _
         Public Property IsJudgeDeleteEmptyValue() As String Implements IDeleteEmptyRows.IsJudgeDeleteEmptyValue
             Get
                 Return _isJudgeDeleteEmptyValue
@@ -652,6 +652,9 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
                             ' Nothing is written back unless a date was chosen. Closing the
                             ' calendar leaves the cell unchanged.
                             If w.IsDateSelect Then
+                                If bind Is Nothing Then
+                                    Throw New BaseException("カレンダー検索ではDataGridView.DataSourceにBindingSourceを設定する必要があります", False)
+                                End If
                                 If (dgv.CurrentRow.IsNewRow) AndAlso (dgv.AllowUserToAddRows) Then
                                     '追加行で検索が実行された場合は、追加行をBindingSourceの追加して行末に移動する
                                     Try
@@ -668,6 +671,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
                                         bind.EndEdit()
                                         '末行に移動されたのでCurrentCellを修正する必要がある
                                         dgv.EndEdit()
+                                        dgv.OnDefaultValuesNeededForce(currentAddress.Y)
                                         dgv.CurrentCell = dgv(currentAddress.X, currentAddress.Y)
                                     Finally
                                         dgv.AllowUserToAddRows = True
@@ -789,6 +793,7 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             dst.IsUniqueInput = Me.IsUniqueInput
             dst.AlignmentHead = Me.AlignmentHead
             dst.AlignmentRows = Me.AlignmentRows
+            dst.ShowSearchIcon = Me.ShowSearchIcon
             dst.ControlSearchMode = Me.ControlSearchMode
             ' EasySearchParams is read-only, so the copy is set through the protected write-only
             ' property.
