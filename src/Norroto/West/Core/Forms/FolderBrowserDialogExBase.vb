@@ -315,7 +315,8 @@ Public Class FolderBrowserDialogExBase
         Select Case _folderPathSaveDirMode
             Case FolderPathSaveDirModeList.Normal
                 ' Normal mode resolves FolderPathSaveDir on its own against the program folder,
-                ' e.g. ".\Sample" becomes <program folder>\Sample.
+                ' e.g. ".\Sample" becomes <program folder>\Sample, and "" is the program folder itself.
+                If FolderPathSaveDir = "" Then Return Environment.CurrentDirectory
                 Return System.IO.Path.GetFullPath(FolderPathSaveDir)
             Case FolderPathSaveDirModeList.ApplicationData
                 fPathDir = SharedApplication.GetSpFolderApplicationData
@@ -338,7 +339,7 @@ Public Class FolderBrowserDialogExBase
         ' Parts are joined without a separator: prefix "FPath", key "Main" and control name
         ' "txtPath" give "FPathMaintxtPath.xml". Pickers sharing a save folder need distinct
         ' combinations.
-        Return FolderPathSaveFilePf & FolderPathAccessKey & _folderPathLinkControl.Name & ".xml"
+        Return FolderPathSaveFilePf & FolderPathAccessKey & If(_folderPathLinkControl Is Nothing, "", _folderPathLinkControl.Name) & ".xml"
     End Function
 
     Private Function ExistsFolderSettingSaveDir() As Boolean
