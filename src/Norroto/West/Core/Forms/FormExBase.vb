@@ -222,7 +222,7 @@ Public Class FormExBase
 
     Private _controlSearchUseAltKey As Boolean = False
 
-    <DefaultValue(True)> _
+    <DefaultValue(False)> _
     <Browsable(True)> _
      <Category("Extend - 検索")> _
      <Description("各コントロールで使用する検索画面の呼び出し補助キー(Alt)を使用する場合はTrueを設定します。")> _
@@ -238,7 +238,7 @@ Public Class FormExBase
     Private _controlSearchUseShiftKey As Boolean = False
 
     <Description("各コントロールで使用する検索画面の呼び出し補助キー(Shift)を使用する場合はTrueを設定します。")> _
-   <DefaultValue(True)> _
+   <DefaultValue(False)> _
     <Browsable(True)> _
     <Category("Extend - 検索")> _
     Public Property ControlSearchUseShiftKey() As Boolean
