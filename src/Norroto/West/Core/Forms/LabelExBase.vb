@@ -625,7 +625,7 @@ Namespace Norroto.West.Core.Forms
                                 ' measured width is within the limit. The empty-string exit ends
                                 ' the loop when not even one character fits, so an empty string is
                                 ' then drawn.
-                                Do Until g.MeasureString(drawStr, Me.Font).Width <= drawRect.Width - drawRect.X
+                                Do Until g.MeasureString(drawStr, Me.Font).Width <= drawRect.Width
                                     If drawStr.Length = 0 Then
                                         Exit Do
                                     End If
@@ -727,6 +727,7 @@ Namespace Norroto.West.Core.Forms
                             e.Graphics.DrawPath(p, ps)
                         End Using
                     End If
+                    ps.Dispose()
 
                 Case LabelFillModeList.WebGradation
                     '上半分の領域で塗りつぶし
@@ -738,6 +739,7 @@ Namespace Norroto.West.Core.Forms
                     MyFillPathGradient(e.Graphics, psA, ptns.BackColorA, ptns.BackColorB)
 
                     '枠線
+                    psA.Dispose()
                     psA = SharedGraphics.CreatePathCircleRectLForTop(rfA, False)
                     If PatternBorderSizeA - 1 >= 0 Then
                         ' The border gradient rectangle starts at the origin and ends at the
@@ -759,18 +761,21 @@ Namespace Norroto.West.Core.Forms
                         rfB.Height = rfB.Height + 1
                     End If
 
+                    psA.Dispose()
                     Dim psB = SharedGraphics.CreatePathCircleRectLForBottom(rfB, True)
                     MyFillPathGradient(e.Graphics, psB, ptns.BackColorC, ptns.BackColorD)
 
+                    psB.Dispose()
                     psB = SharedGraphics.CreatePathCircleRectLForBottom(rfB, False)
                     If PatternBorderSizeA - 1 >= 0 Then
 
                         ' The bottom border gradient starts at the top of the bottom half, so
                         ' BorderColorC to BorderColorD covers only that half.
-                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, rfB.Height + rfB.Y)
+                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, MyBase.Height - rfB.Y)
                         MyDrawPathGradient(e.Graphics, rfc, psB, ptns.BorderColorC, ptns.BorderColorD)
 
                     End If
+                    psB.Dispose()
             End Select
             If isMark Then
                 '名称マークを描画
@@ -832,6 +837,7 @@ Namespace Norroto.West.Core.Forms
                             e.Graphics.DrawPath(p, ps)
                         End Using
                     End If
+                    ps.Dispose()
 
                 Case LabelFillModeList.WebGradation
                     '上半分の領域で塗りつぶし
@@ -841,6 +847,7 @@ Namespace Norroto.West.Core.Forms
                     MyFillPathGradient(e.Graphics, psA, ptns.BackColorA, ptns.BackColorB)
 
                     '枠線
+                    psA.Dispose()
                     psA = SharedGraphics.CreatePathCircleRectRForTop(rfA, False)
                     If PatternBorderSizeA - 1 >= 0 Then
                         Dim rft As RectangleF = New RectangleF(0, 0, rfA.Width + rfA.X, rfA.Height + rfA.Y)
@@ -855,14 +862,17 @@ Namespace Norroto.West.Core.Forms
                         rfB.Height = rfB.Height + 1
                     End If
 
+                    psA.Dispose()
                     Dim psB = SharedGraphics.CreatePathCircleRectRForBottom(rfB, True)
                     MyFillPathGradient(e.Graphics, psB, ptns.BackColorC, ptns.BackColorD)
 
+                    psB.Dispose()
                     psB = SharedGraphics.CreatePathCircleRectRForBottom(rfB, False)
                     If PatternBorderSizeA - 1 >= 0 Then
-                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, rfB.Height + rfB.Y)
+                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, MyBase.Height - rfB.Y)
                         MyDrawPathGradient(e.Graphics, rfc, psB, ptns.BorderColorC, ptns.BorderColorD)
                     End If
+                    psB.Dispose()
             End Select
             If isMark Then
                 '名称マークを描画
@@ -921,6 +931,7 @@ Namespace Norroto.West.Core.Forms
                             e.Graphics.DrawPath(p, ps)
                         End Using
                     End If
+                    ps.Dispose()
 
                 Case LabelFillModeList.WebGradation
                     '上半分の領域で塗りつぶし
@@ -930,6 +941,7 @@ Namespace Norroto.West.Core.Forms
                     MyFillPathGradient(e.Graphics, psA, ptns.BackColorA, ptns.BackColorB)
 
                     '枠線
+                    psA.Dispose()
                     psA = SharedGraphics.CreatePathCircleRectLRForTop(rfA, False)
                     If PatternBorderSizeA - 1 >= 0 Then
                         Dim rft As RectangleF = New RectangleF(0, 0, rfA.Width + rfA.X, rfA.Height + rfA.Y)
@@ -944,14 +956,17 @@ Namespace Norroto.West.Core.Forms
                         rfB.Height = rfB.Height + 1
                     End If
 
+                    psA.Dispose()
                     Dim psB = SharedGraphics.CreatePathCircleRectLRForBottom(rfB, True)
                     MyFillPathGradient(e.Graphics, psB, ptns.BackColorC, ptns.BackColorD)
 
+                    psB.Dispose()
                     psB = SharedGraphics.CreatePathCircleRectLRForBottom(rfB, False)
                     If PatternBorderSizeA - 1 >= 0 Then
-                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, rfB.Height + rfB.Y)
+                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, MyBase.Height - rfB.Y)
                         MyDrawPathGradient(e.Graphics, rfc, psB, ptns.BorderColorC, ptns.BorderColorD)
                     End If
+                    psB.Dispose()
             End Select
             If isMarkL Then
                 '名称マークを描画
@@ -1021,6 +1036,7 @@ Namespace Norroto.West.Core.Forms
                             e.Graphics.DrawPath(p, ps)
                         End Using
                     End If
+                    ps.Dispose()
 
                 Case LabelFillModeList.WebGradation
                     '上半分の領域で塗りつぶし
@@ -1030,6 +1046,7 @@ Namespace Norroto.West.Core.Forms
                     MyFillPathGradient(e.Graphics, psA, ptns.BackColorA, ptns.BackColorB)
 
                     '枠線
+                    psA.Dispose()
                     psA = SharedGraphics.CreatePathBevelRectForTop(rfA, False, PatternCornerSizeA)
                     If PatternBorderSizeA - 1 >= 0 Then
                         Dim rft As RectangleF = New RectangleF(0, 0, rfA.Width + rfA.X, rfA.Height + rfA.Y)
@@ -1044,14 +1061,17 @@ Namespace Norroto.West.Core.Forms
                         rfB.Height = rfB.Height + 1
                     End If
 
+                    psA.Dispose()
                     Dim psB = SharedGraphics.CreatePathBevelRectForBottom(rfB, True, PatternCornerSizeA)
                     MyFillPathGradient(e.Graphics, psB, ptns.BackColorC, ptns.BackColorD)
 
+                    psB.Dispose()
                     psB = SharedGraphics.CreatePathBevelRectForBottom(rfB, False, PatternCornerSizeA)
                     If PatternBorderSizeA - 1 >= 0 Then
-                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, rfB.Height + rfB.Y)
+                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, MyBase.Height - rfB.Y)
                         MyDrawPathGradient(e.Graphics, rfc, psB, ptns.BorderColorC, ptns.BorderColorD)
                     End If
+                    psB.Dispose()
             End Select
 
             Dim rt As New RectangleF
@@ -1100,6 +1120,7 @@ Namespace Norroto.West.Core.Forms
                             e.Graphics.DrawPath(p, ps)
                         End Using
                     End If
+                    ps.Dispose()
 
                 Case LabelFillModeList.WebGradation
                     '上半分の領域で塗りつぶし
@@ -1109,6 +1130,7 @@ Namespace Norroto.West.Core.Forms
                     MyFillPathGradient(e.Graphics, psA, ptns.BackColorA, ptns.BackColorB)
 
                     '枠線
+                    psA.Dispose()
                     psA = SharedGraphics.CreatePathRoundRectForTop(rfA, False, PatternCornerSizeA * 2.0!)
                     If PatternBorderSizeA - 1 >= 0 Then
                         Dim rft As RectangleF = New RectangleF(0, 0, rfA.Width + rfA.X, rfA.Height + rfA.Y)
@@ -1123,14 +1145,17 @@ Namespace Norroto.West.Core.Forms
                         rfB.Height = rfB.Height + 1
                     End If
 
+                    psA.Dispose()
                     Dim psB = SharedGraphics.CreatePathRoundRectForBottom(rfB, True, PatternCornerSizeA * 2.0!)
                     MyFillPathGradient(e.Graphics, psB, ptns.BackColorC, ptns.BackColorD)
 
+                    psB.Dispose()
                     psB = SharedGraphics.CreatePathRoundRectForBottom(rfB, False, PatternCornerSizeA * 2.0!)
                     If PatternBorderSizeA - 1 >= 0 Then
-                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, rfB.Height + rfB.Y)
+                        Dim rfc As RectangleF = New RectangleF(rfB.X, rfB.Y, rfB.Width + rfB.X, MyBase.Height - rfB.Y)
                         MyDrawPathGradient(e.Graphics, rfc, psB, ptns.BorderColorC, ptns.BorderColorD)
                     End If
+                    psB.Dispose()
             End Select
 
             Dim rt As New RectangleF
