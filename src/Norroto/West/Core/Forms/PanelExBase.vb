@@ -89,7 +89,7 @@ Namespace Norroto.West.Core.Forms
                 Case BorderStyleList.Draw3D
                     ' The border is painted before the base call, so Paint event handlers draw on
                     ' top of it.
-                    ControlPaint.DrawBorder3D(e.Graphics, 0, 0, Me.Width + 1, Me.Height + 1, Border3DStyle.Etched, Border3DSide.All)
+                    ControlPaint.DrawBorder3D(e.Graphics, 0, 0, Me.ClientSize.Width, Me.ClientSize.Height, Border3DStyle.Etched, Border3DSide.All)
             End Select
             MyBase.OnPaint(e)
         End Sub
@@ -119,6 +119,11 @@ Namespace Norroto.West.Core.Forms
                 AddHandler e.Control.LocationChanged, AddressOf AddControlLocationChanged
             End If
             MyBase.OnControlAdded(e)
+        End Sub
+
+        Protected Overrides Sub OnControlRemoved(ByVal e As System.Windows.Forms.ControlEventArgs)
+            RemoveHandler e.Control.LocationChanged, AddressOf AddControlLocationChanged
+            MyBase.OnControlRemoved(e)
         End Sub
 
         Private Sub AddControlLocationChanged(ByVal sender As Object, ByVal e As System.EventArgs)
