@@ -419,12 +419,13 @@ Namespace Norroto.West.Core.Forms
             Dim rtn As String = ""
             ' This changes the working directory for the whole process on each call. Relative
             ' folders then resolve against the program folder, e.g. Normal with ".\Sample" gives
-            ' StartupPath\Sample.
+            ' StartupPath\Sample, and Normal with "" gives StartupPath.
             Environment.CurrentDirectory = Application.StartupPath
             ' This reads the backing field, so an override of PrintSettingSaveDirMode is not
             ' consulted here.
             Select Case Me._printSettingSaveDirMode
                 Case PrintSettingSaveDirModeList.Normal
+                    If Me.PrintSettingSaveDir = "" Then Return Environment.CurrentDirectory
                     Return Path.GetFullPath(Me.PrintSettingSaveDir)
                 Case PrintSettingSaveDirModeList.ApplicationData
                     rtn = SharedApplication.GetSpFolderApplicationData()
