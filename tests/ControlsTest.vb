@@ -106,6 +106,21 @@ Public Class ControlsTest
         Assert.Equal("-1.5", _frm.txtNum.Text)
     End Sub
 
+    <Fact>
+    Public Sub TypedKeysOutlastAutoCastAndTheDefaultDigitLimit()
+        _frm.txtLinked.IsAutoFormat = TextBoxExBase.AutoFormatList.Numeric
+        _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.Numeric
+        FormTestHelper.UserType(_frm.txtLinked, "123")
+        Assert.Equal("123", _frm.txtLinked.Text)
+        FormTestHelper.UserClick(_frm.txtNum)
+        _frm.txtLinked.IsAutoFormat = TextBoxExBase.AutoFormatList.None
+        _frm.txtLinked.ErrorCheckType = TextBoxExBase.ErrorCheckTypeList.NarrowChar
+        _frm.txtLinked.IsAutoCast = True
+        _frm.txtLinked.Text = ""
+        FormTestHelper.UserType(_frm.txtLinked, "aガ")
+        Assert.Equal("aｶﾞ", _frm.txtLinked.Text)
+    End Sub
+
     <Theory>
     <InlineData(TextBoxExBase.ErrorCheckTypeList.Number, "0123", "12a")>
     <InlineData(TextBoxExBase.ErrorCheckTypeList.NarrowChar, "abc1", "abｃ")>

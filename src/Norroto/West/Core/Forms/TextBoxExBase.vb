@@ -1676,7 +1676,7 @@ Namespace Norroto.West.Core.Forms
                     If SharedCheck.IsNarrowChar(tmpTo) = False Then Return True
 
                     '' 変換によるキャストが発生した時にはKeyCharの更新を行なう
-                    If tmpS <> tmpTo Then
+                    If tmpS <> tmpTo AndAlso tmpTo.Length = 1 Then
                         ' With IsAutoCast on, the converted character replaces the typed one
                         ' before the base TextBox inserts it. Char.Parse requires the conversion
                         ' to yield exactly one character.
@@ -1702,7 +1702,7 @@ Namespace Norroto.West.Core.Forms
                         Return True
                     End If
                     '' 変換によるキャストが発生した時にはKeyCharの更新を行なう
-                    If tmpS <> tmpTo Then
+                    If tmpS <> tmpTo AndAlso tmpTo.Length = 1 Then
                         e.KeyChar = Char.Parse(tmpTo)
                     End If
                 Case ErrorCheckTypeList.UpperNarrowChar
@@ -1714,7 +1714,7 @@ Namespace Norroto.West.Core.Forms
                         Return True
                     End If
                     '' 変換によるキャストが発生した時にはKeyCharの更新を行なう
-                    If tmpS <> tmpTo Then
+                    If tmpS <> tmpTo AndAlso tmpTo.Length = 1 Then
                         e.KeyChar = Char.Parse(tmpTo)
                     End If
                     '' ---
@@ -2607,6 +2607,8 @@ Namespace Norroto.West.Core.Forms
                     Return MyBase.MaxLength
                 Case AutoFormatList.Numeric
                     '' --- 数値
+                    ' A zero integer-digit limit means no limit, so the current width is kept.
+                    If MaxNumericSeisu = 0 Then Return MyBase.MaxLength
                     Dim value As Integer = MaxNumericSeisu
                     ' The Numeric edit width is integer digits plus decimal digits, plus one for
                     ' the dot and one for minus. With 5, 2 and minus allowed it is 9.
