@@ -206,7 +206,7 @@ Public Class Bond999JobTest
         button("tsbFirst").PerformClick()
         Assert.Equal(0, _frm.dgvCsv.CurrentCell.RowIndex)
         button("tsbLast").PerformClick()
-        Assert.Equal(_frm.dgvCsv.Rows.Count - 1, _frm.dgvCsv.CurrentCell.RowIndex)
+        Assert.Equal(_frm.dgvCsv.NewRowIndex - 1, _frm.dgvCsv.CurrentCell.RowIndex)
     End Sub
 
     <Fact>

@@ -419,6 +419,8 @@ Public Class ToolStripDataGridViewExBase
             If .CurrentCell Is Nothing Then Return
             'レコードが２件存在しない場合: 戻る
             If .Rows.Count <= 1 Then Return
+            Dim lastIndex As Integer = .Rows.Count - 1
+            If .NewRowIndex >= 0 Then lastIndex = .NewRowIndex - 1
 
             '先頭移動指示によりカレントセルが先頭に存在する場合: 戻る
             '前へ移動: かつカレントセルが先頭に存在する場合: 戻る
@@ -431,9 +433,8 @@ Public Class ToolStripDataGridViewExBase
                     If .CurrentCell.RowIndex <= 0 Then Return
                 Case RecordMoveType.MvNext, RecordMoveType.MvLast
                     ' Rows.Count includes the new-row placeholder when the grid allows adding
-                    ' rows. With 5 data rows plus that placeholder, Rows.Count is 6 and the last
-                    ' index is 5, so Next and Last can land on the placeholder row.
-                    If .CurrentCell.RowIndex >= .Rows.Count - 1 Then Return
+                    ' rows, so lastIndex stops before that placeholder row.
+                    If .CurrentCell.RowIndex >= lastIndex Then Return
             End Select
             '編集状態の場合 解除
             If .CurrentCell.IsInEditMode Then .EndEdit()
@@ -462,7 +463,7 @@ Public Class ToolStripDataGridViewExBase
                         .CurrentCell = .Item(col, .CurrentCell.RowIndex + 1)
                     Case RecordMoveType.MvLast
                         '最終行を選択(最終行スクロール)
-                        .CurrentCell = .Item(col, .Rows.Count - 1)
+                        .CurrentCell = .Item(col, lastIndex)
                 End Select
 
                 '選択を外す
