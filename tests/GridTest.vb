@@ -90,6 +90,13 @@ Public Class GridTest
         Assert.True(_frm.dgv.UserModified)
         _frm.dgv.UserModifiedReset()
         Assert.False(_frm.dgv.UserModified)
+        _frm.colName.ErrorCheckType = DataGridViewColumn.DataGridViewTextBoxColumnExBase.ErrorCheckTypeList.NarrowChar
+        _frm.colName.IsAutoCast = True
+        _frm.dgv.CurrentCell = _frm.dgv(1, 0)
+        _frm.dgv.BeginEdit(True)
+        FormTestHelper.UserType(_frm.dgv.EditingControl, "aガ")
+        _frm.dgv.EndEdit()
+        Assert.Equal("aｶﾞ", _frm.Rows(0).Name)
     End Sub
 
     <Fact>

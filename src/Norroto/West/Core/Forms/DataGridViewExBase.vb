@@ -4021,7 +4021,7 @@ Namespace Norroto.West.Core.Forms
                     If SharedCheck.IsNarrowChar(coverNarrowChar) = False Then
                         Return True
                     Else
-                        If oneChar.ToString() <> coverNarrowChar Then
+                        If oneChar.ToString() <> coverNarrowChar AndAlso coverNarrowChar.Length = 1 Then
                             e.KeyChar = Char.Parse(coverNarrowChar)
                         End If
                     End If
@@ -4034,7 +4034,7 @@ Namespace Norroto.West.Core.Forms
                         SharedCheck.IsLowerChar(coverLowerNarrowChar) = False Then
                         Return True
                     Else
-                        If oneChar.ToString() <> coverLowerNarrowChar Then
+                        If oneChar.ToString() <> coverLowerNarrowChar AndAlso coverLowerNarrowChar.Length = 1 Then
                             e.KeyChar = Char.Parse(coverLowerNarrowChar)
                         End If
                     End If
@@ -4047,7 +4047,7 @@ Namespace Norroto.West.Core.Forms
                         SharedCheck.IsUpperChar(coverUpperNarrowChar) = False Then
                         Return True
                     Else
-                        If oneChar.ToString() <> coverUpperNarrowChar Then
+                        If oneChar.ToString() <> coverUpperNarrowChar AndAlso coverUpperNarrowChar.Length = 1 Then
                             e.KeyChar = Char.Parse(coverUpperNarrowChar)
                         End If
                     End If
