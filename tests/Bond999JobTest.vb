@@ -40,6 +40,12 @@ Public Class Bond999JobTest
         Assert.False(_frm.pnlBody.Enabled)
         Assert.True(_frm.btnFnc21.Enabled)
         Assert.False(_frm.btnFnc01.Enabled)
+        Dim hint = Function(f As Bond999) FormTestHelper.AllControls(f).First(Function(c) c.Name = "lblSearchInfo2").Visible
+        Assert.False(hint(_frm))
+        Using second = FormTestHelper.OpenEditor(Sub(f) f.SetVisibleSearchButton = True)
+            second.SharedInfo.MyExHandler = Nothing
+            Assert.True(hint(second))
+        End Using
     End Sub
 
     <Fact>
@@ -62,6 +68,10 @@ Public Class Bond999JobTest
         Assert.False(_frm.pnlHead.Enabled)
         Assert.True(_frm.pnlBody.Enabled)
         Assert.True(_frm.btnFnc01.Enabled)
+        ' A later record with more fields adds the columns it needs.
+        _frm.btnFnc09.PerformClick()
+        Extract("a,b" & vbCrLf & "c,d,e" & vbCrLf)
+        Assert.Equal("a,b,/c,d,e", GridText())
     End Sub
 
     <Fact>
@@ -212,6 +222,7 @@ Public Class Bond999JobTest
     <Fact>
     Public Sub ToolStripExportsTheGridToTheChosenFile()
         Extract("名前,住所" & vbCrLf & "山田,東京" & vbCrLf)
+        _frm.dgvCsv.Columns.Add(New DataGridViewButtonColumn With {.HeaderText = "ボタン"})
         Dim target = Path.Combine(_root, "export.csv")
         Dim strip = FormTestHelper.AllControls(_frm.tsgLog).OfType(Of ToolStrip)().First()
         Dim seen = FormTestHelper.WithDialogs(Sub() strip.Items("tsbSaveCsv").PerformClick(),

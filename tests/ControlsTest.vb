@@ -87,6 +87,13 @@ Public Class ControlsTest
         popup.Refresh()
         Application.DoEvents()
         Assert.True(popup.Bottom < 0 AndAlso popup.Right < 0, popup.Bounds.ToString())
+        ' A one-line balloon to the right of the box is tall enough for its arrow (45 px and the shadow).
+        _frm.ErrorToolTip.ShowAlign = SameToolTip.ShowAlignList.RightTop
+        _frm.ErrorToolTip.ShowPopup("必須", _frm.txtZip)
+        popup.Refresh()
+        Application.DoEvents()
+        Assert.Equal(_frm.RectangleToScreen(_frm.txtZip.Bounds).Right, popup.Left)
+        Assert.InRange(popup.Height, 49, 60)
     End Sub
 
     <Fact>

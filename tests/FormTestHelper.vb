@@ -26,7 +26,7 @@ Public Class FormTestHelper
     End Function
 
     ''' <summary>The form built and shown as MainModule.Main builds it.</summary>
-    Public Shared Function OpenEditor() As Bond999
+    Public Shared Function OpenEditor(Optional ByVal beforeShow As Action(Of Bond999) = Nothing) As Bond999
         GetType(Bond999).Assembly.GetType("CalviRex.MainModule") _
             .GetMethod("FirstAppSetup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
         Dim sharedInfo As New SharedInformation
@@ -35,6 +35,7 @@ Public Class FormTestHelper
         sharedInfo.MyExHandler.LogFilePath = sharedInfo.GetAppDataRoot() & "\NorrotoSystemError.log"
         Dim frm As New Bond999
         frm.SharedInfo = sharedInfo
+        If beforeShow IsNot Nothing Then beforeShow(frm)
         frm.Show()
         Application.DoEvents()
         Return frm

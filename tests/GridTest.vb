@@ -57,6 +57,19 @@ Public Class GridTest
         Assert.True(_frm.dgv.IsCurrentCellInEditMode)
         FormTestHelper.UserKey(_frm.dgv.EditingControl, Keys.Enter)
         Assert.Equal(2, _frm.dgv.CurrentCell.ColumnIndex)
+        ' Tab after the rows of the last edit were removed moves on from the cell.
+        _frm.dgv.EndEdit()
+        _frm.dgv.AllowUserToAddRows = False
+        _frm.dgv.IsBeginEditOnEnter = False
+        _frm.dgv.CurrentCell = _frm.dgv(0, 2)
+        _frm.dgv.BeginEdit(True)
+        _frm.dgv.EndEdit()
+        _frm.Rows.RemoveAt(2)
+        _frm.Rows.RemoveAt(1)
+        _frm.bs.ResetBindings(False)
+        _frm.dgv.CurrentCell = _frm.dgv(0, 0)
+        FormTestHelper.UserKey(_frm.dgv, Keys.Tab)
+        Assert.Equal(New Point(2, 0), _frm.dgv.CurrentCellAddress)
     End Sub
 
     <Fact>
@@ -136,6 +149,13 @@ Public Class GridTest
                                        Return FormTestHelper.ClickButton(f, "選択")
                                    End Function)
         Assert.Equal("乙", _frm.Rows(1).Name)
+        ' A cloned column keeps the parameters as they were and has its own from then on.
+        For Each col As Object In {_frm.colName, New DataGridViewColumn.DataGridViewComboBoxColumnExBase}
+            col.EasySearchParams.ResultMember = "Value"
+            Dim copy = col.Clone()
+            copy.EasySearchParams.ResultMember = "Other"
+            Assert.Equal("Value", col.EasySearchParams.ResultMember)
+        Next
     End Sub
 
     <Fact>

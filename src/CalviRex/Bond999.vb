@@ -199,8 +199,8 @@ Public Class Bond999
         parser.HasFieldsEnclosedInQuotes = True
         parser.TrimWhiteSpace = True
 
-        ' The first record fixes the column count and names the columns "1", "2", … Later records
-        ' must have no more fields than this.
+        ' The first record fixes the column count and names the columns "1", "2", … A later record
+        ' with more fields adds the columns it needs, named the same way.
         If Not parser.EndOfData Then
             Dim Fields As String() = parser.ReadFields()
             Dim Columns As Integer = Fields.Length
@@ -223,6 +223,7 @@ Public Class Bond999
             dr(0) = dataRowCounter
 
             For i As Integer = 0 To Columns - 1
+                If i >= csvRecords.Columns.Count Then csvRecords.Columns.Add(New DataColumn(CStr(i + 1)))
                 dr(i) = Fields(i) '一列ずつデータセット
             Next
 

@@ -73,8 +73,7 @@ Public Class FormExMain
       Me._myLabels.Add(Me.lblFnc12)
       Me._myLabels.Add(Me.lblFnc21)
     End If
-    ' Any value given to SetVisibleSearchButton before load is reset here.
-    _SearchButtonVisible = False
+    ' A value given to SetVisibleSearchButton before load is applied here.
     SetSearchControl()
 
     MyBase.OnLoad(e)

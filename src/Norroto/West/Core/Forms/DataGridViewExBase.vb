@@ -2718,11 +2718,16 @@ Namespace Norroto.West.Core.Forms
                 csv.IsEncircle = True
                 csv.Delimiter = ","
 
-                ' The header holds the HeaderText of every visible column.
+                ' The header holds the HeaderText of every visible column that the rows export.
                 If _isExportHeader Then
                     '列ヘッダ書込み
                     For cIndex As Integer = 0 To Me.ColumnCount - 1
                         If Not Me.Columns(cIndex).Visible Then
+                            Continue For
+                        End If
+                        If Not (TypeOf Me.Columns(cIndex) Is DataGridViewTextBoxColumn OrElse
+                            TypeOf Me.Columns(cIndex) Is DataGridViewComboBoxColumn OrElse
+                            TypeOf Me.Columns(cIndex) Is DataGridViewCheckBoxColumn) Then
                             Continue For
                         End If
                         csv.WriteFieldAppend( _
@@ -3065,7 +3070,7 @@ Namespace Norroto.West.Core.Forms
                         If Me.IsMustEnterKeyProcess(CInt(keyData) And Not CInt(Keys.Modifiers)) OrElse Me.IsMustTabKeyProcess(CInt(keyData) And Not CInt(Keys.Modifiers)) Then
                             '対象キーの場合
 
-                            If Me.Rows(_editRowIndex).IsNewRow Then
+                            If _editRowIndex < Me.RowCount AndAlso Me.Rows(_editRowIndex).IsNewRow Then
                                 '新規行の場合
 
                                 'ユーザー入力がない状態(空白選択)の場合

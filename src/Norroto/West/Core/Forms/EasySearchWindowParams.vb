@@ -394,7 +394,15 @@ Public Class EasySearchWindowParams
 #End Region
 
 #Region "Function/Sub"
-
+    ''' <summary>
+    ''' Returns a copy with its own list of search items, so a cloned column's settings and results
+    ''' stay apart from the original's.
+    ''' </summary>
+    Public Function Clone() As EasySearchWindowParams
+        Dim dst As EasySearchWindowParams = CType(Me.MemberwiseClone(), EasySearchWindowParams)
+        If Me._searchItems IsNot Nothing Then dst._searchItems = New Generic.List(Of EasySearchWindowParamItems)(Me._searchItems)
+        Return dst
+    End Function
 #End Region
 
 

@@ -544,7 +544,8 @@ Namespace Norroto.West.Core.Forms
                     drawAreaWidth = drawAreaMinSize
                 End If
             End If
-            If mode = 1 OrElse mode = 3 Then
+            ' An arrow on the left or right (modes 0 and 2, set below) sits along the height.
+            If align >= ShowAlignList.LeftTop Then
                 If drawAreaHeight < drawAreaMinSize Then
                     drawAreaHeight = drawAreaMinSize
                 End If

@@ -531,8 +531,9 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             ' 検索
             c.ShowSearchIcon = Me.ShowSearchIcon
             c.ControlSearchMode = Me.ControlSearchMode
-            ' Assigned through the protected setter because EasySearchParams itself has no setter.
-            c.SetEasySearchParams = Me.EasySearchParams
+            ' A copy is assigned through the protected setter because EasySearchParams itself has
+            ' no setter.
+            c.SetEasySearchParams = Me.EasySearchParams.Clone()
             Return c
         End Function
 

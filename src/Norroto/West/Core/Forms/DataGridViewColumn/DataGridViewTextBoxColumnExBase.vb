@@ -795,9 +795,9 @@ Namespace Norroto.West.Core.Forms.DataGridViewColumn
             dst.AlignmentRows = Me.AlignmentRows
             dst.ShowSearchIcon = Me.ShowSearchIcon
             dst.ControlSearchMode = Me.ControlSearchMode
-            ' EasySearchParams is read-only, so the copy is set through the protected write-only
-            ' property.
-            dst.SetEasySearchParams = Me.EasySearchParams
+            ' EasySearchParams is read-only, so a copy of it is set through the protected
+            ' write-only property.
+            dst.SetEasySearchParams = Me.EasySearchParams.Clone()
 
             Return dst
         End Function
